@@ -1,0 +1,3 @@
+Public Class fDetails
+
+End Class

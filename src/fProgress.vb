@@ -1,0 +1,3 @@
+Public Class fProgress
+
+End Class
