@@ -59,6 +59,10 @@ Module Program
         Main.ODC.Close()
         NewFolder()
         If Started Then
+            For Each Child As Form In Main.MdiChildren
+                Child.Dispose()
+                Application.DoEvents()
+            Next
             Main.ConnectionOpen()
             Main.NewStartLoad()
         Else

@@ -1,0 +1,91 @@
+Public Class DataBaseTests
+
+    <Fact>
+    Public Sub AMissingDataBaseIsRestoredFromItsBackup()
+        OnUi(Sub()
+                 Dim Main = Start()
+                 Main.ODC.Close()
+                 File.Move("cs.bd", "cs.bd.back")
+                 WhenModal(Reply(DialogResult.Yes), Reply(DialogResult.OK))
+                 Main.ConnectionOpen()
+                 Assert.False(Main.NoBase)
+                 Assert.True(File.Exists("cs.bd"))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ADamagedDataBaseWithNoBackupLeavesNoBase()
+        OnUi(Sub()
+                 Dim Main = Start()
+                 Main.ODC.Close()
+                 File.WriteAllText("cs.bd", "not a database")
+                 Shown.Clear()
+                 WhenModal(Reply(DialogResult.Yes), Reply(DialogResult.OK))
+                 Main.ConnectionOpen()
+                 Assert.True(Main.NoBase)
+                 Assert.Contains("00x02x03", File.ReadAllText(Path.Combine(Application.StartupPath, "cs.err"), System.Text.Encoding.Default))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AnOlderDataBaseIsUpgraded()
+        OnUi(Sub()
+                 Dim Main = Start()
+                 NewSection("Ауди")
+                 Main.ODUC.CommandText = "DELETE FROM Settings WHERE NSettings >= 20"
+                 Main.ODUC.ExecuteNonQuery()
+                 Main.ODUC.CommandText = "DROP TABLE LRP1"
+                 Main.ODUC.ExecuteNonQuery()
+                 WhenModal(Sub(Dialog)
+                               Dim Convert = DirectCast(Dialog, fConvertDB)
+                               Convert.butGo.PerformClick()
+                               Assert.Equal("Запустить программу", Convert.butGo.Text)
+                               Convert.butGo.PerformClick()
+                           End Sub)
+                 ' As mfMain_Load runs it: the dialog sits under the splash.
+                 Cars_Statistics.My.MyProject.Forms.fSplash.Show()
+                 Main.NewStartLoad()
+                 Cars_Statistics.My.MyProject.Forms.fSplash.Dispose()
+                 ' At the real start the main window is not shown yet while the dialog runs; here
+                 ' it is, and Mono leaves it disabled after the dialog.
+                 Main.Enabled = True
+                 Assert.True(File.Exists("cs.bd.back"))
+                 Assert.Equal(24, Rows("SELECT * FROM Settings").Count)
+                 Assert.Equal("1,9", Rows("SELECT * FROM Settings WHERE NSettings = 23")(0)("ValueSettings"))
+                 Assert.Equal(0, Rows("SELECT * FROM LRP1").Count)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SettingsAreSavedAndReadBack()
+        OnUi(Sub()
+                 Dim Main = Start()
+                 Main.MiniKMData = "Расход топлива"
+                 Main.CloseOrNot = False
+                 Main.cPenForOil = Color.Red
+                 Main.SaveSettings()
+                 Main.MiniKMData = "" : Main.CloseOrNot = True : Main.cPenForOil = Color.Empty
+                 Main.NewStartLoad()
+                 Assert.Equal("Расход топлива", Main.MiniKMData)
+                 Assert.False(Main.CloseOrNot)
+                 Assert.Equal(Color.Red.ToArgb, Main.cPenForOil.ToArgb)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ASectionOpensFromTheDropDownAndIsMarked()
+        OnUi(Sub()
+                 Dim Main = Start()
+                 NewSection("Ауди")
+                 NewSection("Лада")
+                 Window("Ауди").Dispose()
+                 Main.tssbCars.DropDownItems(0).PerformClick()
+                 Application.DoEvents()
+                 Assert.NotNull(Window("Ауди"))
+                 Assert.Equal("Ауди", Main.tssbCars.Text)
+                 Assert.NotNull(Main.tssbCars.DropDownItems(0).Image)
+                 Assert.Null(Main.tssbCars.DropDownItems(1).Image)
+             End Sub)
+    End Sub
+
+End Class
