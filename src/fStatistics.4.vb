@@ -11,7 +11,7 @@ Partial Public Class fStatistics
     Private Sub ciRecType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ciRecType.SelectedIndexChanged
         ' Minus is selected by default and both signs are disabled; only КАСКО, ОСАГО, ГринКард
         ' and unknown kinds turn them back on.
-        rbMinus.Select() : rbMinus.Enabled = False : rbPlus.Enabled = False
+        rbMinus.Checked = True : rbMinus.Enabled = False : rbPlus.Enabled = False
         ' Every kind starts from this reset state, so a branch only has to enable what it needs;
         ' the fuel amount returns to 0 on each change.
         cbRecOther.Enabled = False : tbOil.Enabled = False : tbOil.Text = CStr(0)

@@ -43,6 +43,10 @@ Partial Public Class fStatistics
             mfMain.lvForFindIndex.Items.Add(LItem)
         Next
         mfMain.lvForFindIndex.EndUpdate()
+        ' The buttons disabled while the list was empty come back with its first record.
+        For J = 0 To tsHistory.Items.Count - 1
+            tsHistory.Items(J).Enabled = True
+        Next
         NoRecS = False
         Me.Cursor = Cursors.Default
         Exit Sub

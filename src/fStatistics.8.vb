@@ -426,13 +426,14 @@ Partial Public Class fStatistics
     End Sub
 
     Private Sub cmsRegularPay_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles cmsRegularPay.Opening
-        ' With NoRecS set, every item is disabled, Add included.
+        ' With NoRecS set, every item is disabled, Add included; with records Add is enabled again.
         If NoRecS Then
             mnuAddRegularPay.Enabled = False
             mnuEditRegularPay.Enabled = False
             mnuDeleteRegularPay.Enabled = False
             mnuRunRegularPay.Enabled = False
         Else
+            mnuAddRegularPay.Enabled = True
             Try
                 ' When no item is focused, FocusedItem is Nothing, and the exception disables Edit
                 ' and Delete.

@@ -425,8 +425,7 @@ Partial Public Class mfMain
     Private Sub SavePicTool_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChartSaveTool.Click
         SFD.Filter = "JPEG-file (*.jpg)|*.jpg"
         SFD.FileName = "Chart.jpg"
-        SFD.ShowDialog()
-        If SFD.FileName <> "" Then
+        If SFD.ShowDialog() = Windows.Forms.DialogResult.OK Then
             fCharts.Chart.SaveImage(SFD.FileName, System.Drawing.Imaging.ImageFormat.Jpeg)
         End If
     End Sub

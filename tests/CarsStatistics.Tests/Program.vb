@@ -56,6 +56,9 @@ Module Program
 
     ''' <summary>Starts the program once (mfMain_Load), then reloads a fresh cs.bd for each test.</summary>
     Public Function Start() As mfMain
+        ' An answer a test left unused must not fall to the next test's windows.
+        Tickers.ForEach(Sub(T) T.Dispose())
+        Tickers.Clear()
         Main.ODC.Close()
         NewFolder()
         If Started Then
@@ -78,6 +81,7 @@ Module Program
     ''' inside their modal loops; the caption and texts of each are kept in Shown.
     ''' </summary>
     Public Shown As New List(Of String)
+    Private Tickers As New List(Of System.Windows.Forms.Timer)
     Public Sub WhenModal(ByVal ParamArray Actions() As Action(Of Form))
         Dim Queue As New Queue(Of Action(Of Form))(Actions)
         Dim Ticker As New System.Windows.Forms.Timer With {.Interval = 50}
@@ -91,6 +95,7 @@ Module Program
                                     Next
                                     If Queue.Count = 0 Then Ticker.Dispose()
                                 End Sub
+        Tickers.Add(Ticker)
         Ticker.Start()
     End Sub
 
@@ -122,6 +127,30 @@ Module Program
         Main.ODDA.SelectCommand.CommandText = Sql
         Main.ODDA.Fill(Data, "T")
         Return Data.Tables("T").Rows
+    End Function
+
+    ''' <summary>Enters a record through the section window's edit panel and presses OK.</summary>
+    Public Sub AddRecord(ByVal Section As fStatistics, ByVal Kind As String, ByVal Sum As String, Optional ByVal Run As String = "", Optional ByVal Litres As String = "0", Optional ByVal Name As String = Nothing, Optional ByVal Income As Boolean = False, Optional ByVal Day As Date = Nothing)
+        Section.tsbNewRec.PerformClick()
+        Section.ciRecType.Text = Kind
+        If Name IsNot Nothing Then Section.cbRecOther.Text = Name
+        If Day <> Nothing Then Section.dtpDate.Value = Day
+        Section.tbSum.Text = Sum
+        If Run <> "" Then Section.chbRun.Checked = True : Section.tbRun.Text = Run
+        If Kind = "Топливо" Then Section.tbOil.Text = Litres
+        If Income Then Section.rbPlus.Checked = True
+        Section.bOK.PerformClick()
+    End Sub
+
+    ''' <summary>A new section "Ауди" with its window.</summary>
+    Public Function NewSectionWindow() As fStatistics
+        Start()
+        NewSection("Ауди")
+        Return Window("Ауди")
+    End Function
+
+    Public Function Records() As DataRowCollection
+        Return Rows("SELECT * FROM 1 ORDER BY NumberPay")
     End Function
 
 End Module
