@@ -1,0 +1,68 @@
+Public Class ChartTests
+
+    ''' <summary>A section with fuel fills over a year, a wash, a repair and two user kinds, entered through its window.</summary>
+    Private Function SectionWithFills() As fStatistics
+        Dim Section = NewSectionWindow()
+        Dim Litres() As String = {"40", "35", "42", "38", "41", "36", "39", "37", "40"}
+        For i As Integer = 0 To Litres.Length - 1
+            AddRecord(Section, "Топливо", CStr(1800 + 50 * i), CStr(10500 + 450 * i), Litres(i), Day:=Date.Today.AddDays(45 * (i - 9)))
+        Next
+        AddRecord(Section, "Мойка", "300", Day:=Date.Today.AddDays(-3))
+        AddRecord(Section, "Ремонт", "5000", Day:=Date.Today.AddDays(-2))
+        AddRecord(Section, "Другое", "150", Name:="Антифриз", Day:=Date.Today.AddDays(-2))
+        AddRecord(Section, "Другое", "90", Name:="Щётки", Day:=Date.Today.AddDays(-1))
+        Return Section
+    End Function
+
+    <Fact>
+    Public Sub MiniChartsDrawEachChosenMetricOnEitherSide()
+        OnUi(Sub()
+                 Dim Section = SectionWithFills()
+                 If Not Main.tsbMiniShow.Checked Then Main.tsbMiniShow.PerformClick()
+                 For Each Metric In {"Стоимость литра топлива", "Залито литров на заправке", "Пробег на заправке", "Расход топлива", "Cтоимость 1 км. пробега"}
+                     Main.MiniOilData = Metric
+                     Main.MiniKMData = Metric
+                     Main.MiniChoice()
+                     Assert.True(Main.MiniChart1.Series("a").Points.Count > 1, Metric)
+                     Assert.True(Main.MiniChart2.Series("a").Points.Count > 1, Metric)
+                 Next
+                 Main.tsbBottomMini.PerformClick()
+                 Assert.Equal(DockStyle.Bottom, Main.tlpMain.Dock)
+                 Main.tsbLeftMini.PerformClick()
+                 Assert.Equal(DockStyle.Left, Main.tlpMain.Dock)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheChartWindowDrawsEachChartAndSavesIt()
+        OnUi(Sub()
+                 Dim Section = SectionWithFills()
+                 Main.tsbCharts.PerformClick()
+                 Dim Tools = Main.tsdbOil.DropDownItems.Cast(Of ToolStripItem).Concat(Main.tsdbRun.DropDownItems.Cast(Of ToolStripItem)).Concat(Main.tsdbPipe.DropDownItems.Cast(Of ToolStripItem)).ToList
+                 Assert.Equal(16, Tools.Count)
+                 For Each Tool In Tools
+                     Tool.PerformClick()
+                     Assert.False(Cars_Statistics.My.MyProject.Forms.fCharts.lblNoCharts.Visible, Tool.Text)
+                     Assert.True(Cars_Statistics.My.MyProject.Forms.fCharts.Chart.Series(0).Points.Count > 1, Tool.Text)
+                 Next
+                 Dim Picture As String = Path.Combine(Environment.CurrentDirectory, "Chart.jpg")
+                 Main.SFD.InitialDirectory = Environment.CurrentDirectory
+                 WhenModal(Reply(DialogResult.Cancel))
+                 Main.ChartSaveTool.PerformClick()
+                 Assert.False(File.Exists(Picture))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TooFewRecordsShowNoChart()
+        OnUi(Sub()
+                 Dim Section = NewSectionWindow()
+                 AddRecord(Section, "Топливо", "1800", "10500", "40")
+                 Main.tsbCharts.PerformClick()
+                 Main.OilPriceTool.PerformClick()
+                 Assert.True(Cars_Statistics.My.MyProject.Forms.fCharts.lblNoCharts.Visible)
+                 Assert.Equal("Недостаточно данных!", Cars_Statistics.My.MyProject.Forms.fCharts.lblNoCharts.Text)
+             End Sub)
+    End Sub
+
+End Class
