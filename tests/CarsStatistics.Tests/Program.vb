@@ -153,4 +153,12 @@ Module Program
         Return Rows("SELECT * FROM 1 ORDER BY NumberPay")
     End Function
 
+    ''' <summary>Types a file's full path into an open or save dialog and accepts it.</summary>
+    Public Function ChooseFile(ByVal FileName As String) As Action(Of Form)
+        Return Sub(Dialog)
+                   Dialog.Controls.OfType(Of ComboBox).First(Function(C) C.DropDownStyle = ComboBoxStyle.DropDown).Text = FileName
+                   Dialog.Controls.OfType(Of Button).First(Function(B) B.Text = "Save" Or B.Text = "Open").PerformClick()
+               End Sub
+    End Function
+
 End Module
