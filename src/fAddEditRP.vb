@@ -25,7 +25,7 @@ Public Class fAddEditRP
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
-        Dispose()
+        DialogResult = DialogResult.Cancel : Dispose()
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
@@ -78,7 +78,9 @@ Public Class fAddEditRP
         ' This is set even when the save failed, because it is not tied to SaveOK.
         fStatistics.LastIRP = CInt(IdRP)
         ' On failure the dialog stays open so the user can correct the input and save again.
-        If SaveOK Then Dispose()
+        ' The answer ends the modal loop before the form goes; Mono leaves the other windows
+        ' disabled after a dialog that is only disposed.
+        If SaveOK Then DialogResult = DialogResult.OK : Dispose()
     End Sub
 
     Private Sub AddRP()

@@ -90,8 +90,9 @@ Public Class fConvertDB
 
             Case "Запустить программу"
                 ' Reached only after a successful UpdateDataBase19 changed the caption. Disposing
-                ' the dialog lets the caller's startup continue.
-                Me.Dispose()
+                ' the dialog lets the caller's startup continue. The answer ends the modal loop first;
+                ' Mono leaves the other windows disabled after a dialog that is only disposed.
+                Me.DialogResult = DialogResult.OK : Me.Dispose()
 
         End Select
 

@@ -46,9 +46,7 @@ Public Class DataBaseTests
                  Cars_Statistics.My.MyProject.Forms.fSplash.Show()
                  Main.NewStartLoad()
                  Cars_Statistics.My.MyProject.Forms.fSplash.Dispose()
-                 ' At the real start the main window is not shown yet while the dialog runs; here
-                 ' it is, and Mono leaves it disabled after the dialog.
-                 Main.Enabled = True
+                 Assert.True(Main.Enabled)
                  Assert.True(File.Exists("cs.bd.back"))
                  Assert.Equal(24, Rows("SELECT * FROM Settings").Count)
                  Assert.Equal("1,9", Rows("SELECT * FROM Settings WHERE NSettings = 23")(0)("ValueSettings"))

@@ -35,9 +35,11 @@ Module Program
             Ready.WaitOne()
         End If
         Dim Failure As Exception = Nothing
+        ModalFailures.Clear()
         Marshal.Invoke(Sub()
                            Try
                                Body()
+                               If ModalFailures.Count > 0 Then Failure = ModalFailures(0)
                            Catch ex As Exception
                                Failure = ex
                            End Try
@@ -78,18 +80,25 @@ Module Program
 
     ''' <summary>
     ''' Handles the next modal windows (message boxes, dialogs) in turn, from a timer that ticks
-    ''' inside their modal loops; the caption and texts of each are kept in Shown.
+    ''' inside their modal loops, the latest opened first; the caption and texts of each are kept in Shown.
     ''' </summary>
     Public Shown As New List(Of String)
     Private Tickers As New List(Of System.Windows.Forms.Timer)
+    Private ModalFailures As New List(Of Exception)
     Public Sub WhenModal(ByVal ParamArray Actions() As Action(Of Form))
         Dim Queue As New Queue(Of Action(Of Form))(Actions)
         Dim Ticker As New System.Windows.Forms.Timer With {.Interval = 50}
         AddHandler Ticker.Tick, Sub()
-                                    For Each Modal As Form In Application.OpenForms.Cast(Of Form).ToList
+                                    For Each Modal As Form In Application.OpenForms.Cast(Of Form).Reverse.ToList
                                         If Modal.Modal AndAlso Modal.Visible AndAlso Queue.Count > 0 Then
                                             Shown.Add(Modal.Text & ": " & String.Join(" ", AllText(Modal)))
-                                            Queue.Dequeue()(Modal)
+                                            Try
+                                                Queue.Dequeue()(Modal)
+                                            Catch ex As Exception
+                                                ' A failed check inside a dialog fails the test, not the dialog's loop.
+                                                ModalFailures.Add(ex)
+                                                Modal.DialogResult = DialogResult.Cancel
+                                            End Try
                                             Exit For
                                         End If
                                     Next
@@ -103,6 +112,11 @@ Module Program
     Public Function Reply(ByVal Result As DialogResult) As Action(Of Form)
         Return Sub(Modal) Modal.DialogResult = Result
     End Function
+
+    ''' <summary>A user's click on a control that cannot take one here (hidden tab, header).</summary>
+    Public Sub Press(ByVal Target As Control, Optional ByVal Handler As String = "OnClick", Optional ByVal Args As EventArgs = Nothing)
+        Target.GetType.GetMethod(Handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Target, {If(Args, EventArgs.Empty)})
+    End Sub
 
     Private Function AllText(ByVal Parent As Control) As IEnumerable(Of String)
         Return Parent.Controls.Cast(Of Control).SelectMany(Function(C) {C.Text}.Concat(AllText(C)))

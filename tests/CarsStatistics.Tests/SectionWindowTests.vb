@@ -130,11 +130,11 @@ Public Class SectionWindowTests
                  AddRecord(Section, "Парковка", "50")
                  AddRecord(Section, "Ремонт", "1200")
                  Dim Sums = Function() Section.lvHistory.Items.Cast(Of ListViewItem).Select(Function(I) I.SubItems(2).Text).ToArray
-                 Section.lvHistory.GetType.GetMethod("OnColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Section.lvHistory, {New ColumnClickEventArgs(2)})
+                 Press(Section.lvHistory, "OnColumnClick", New ColumnClickEventArgs(2))
                  Assert.Equal({"50", "300", "1200"}, Sums())
                  Assert.StartsWith("▲", Section.lvHistory.Columns(2).Text)
                  Assert.Equal("Дата", Section.lvHistory.Columns(1).Text)
-                 Section.lvHistory.GetType.GetMethod("OnColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Section.lvHistory, {New ColumnClickEventArgs(2)})
+                 Press(Section.lvHistory, "OnColumnClick", New ColumnClickEventArgs(2))
                  Assert.Equal({"1200", "300", "50"}, Sums())
                  Assert.StartsWith("▼", Section.lvHistory.Columns(2).Text)
              End Sub)

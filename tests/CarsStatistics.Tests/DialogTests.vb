@@ -1,0 +1,171 @@
+Public Class DialogTests
+
+    <Fact>
+    Public Sub OptionsAreSavedForTheSectionAndCancelKeepsThem()
+        OnUi(Sub()
+                 Dim Section = NewSectionWindow()
+                 AddRecord(Section, "Мойка", "300")
+                 WhenModal(Sub(Dialog)
+                               Dim Options = DirectCast(Dialog, fOptions)
+                               Assert.Equal("Ауди", Options.cbOptionsCar.Text)
+                               Options.ciCurrency.SelectedIndex = 3
+                               Options.cbGrid.Checked = False
+                               Options.tbTORun.Text = "10000"
+                               Options.OK_Button.PerformClick()
+                           End Sub)
+                 Main.tsbOptions.PerformClick()
+                 Dim Row = Rows("SELECT * FROM CarList")(0)
+                 Assert.Equal({4, 10000}, {Row("CarCurrency"), Row("TODelta")})
+                 Assert.False(Row("ShowGrid"))
+                 Assert.Equal("EUR", Section.CurrencyDec)
+                 Assert.False(Section.lvHistory.GridLines)
+                 WhenModal(Sub(Dialog)
+                               DirectCast(Dialog, fOptions).ciCurrency.SelectedIndex = 0
+                               DirectCast(Dialog, fOptions).Cancel_Button.PerformClick()
+                           End Sub)
+                 Main.tsbOptions.PerformClick()
+                 Assert.Equal(4, Rows("SELECT * FROM CarList")(0)("CarCurrency"))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ChartColoursChangeThePreviewAndReset()
+        OnUi(Sub()
+                 Dim Section = NewSectionWindow()
+                 WhenModal(Sub(Dialog)
+                               Dim Options = DirectCast(Dialog, fOptions)
+                               WhenModal(Sub(Colours) Colours.DialogResult = DialogResult.OK)
+                               Options.ColorDialog.Color = Color.Yellow
+                               Press(Options.pbcOil)
+                               Assert.Equal(Color.Yellow.ToArgb, Main.cPenForOil.ToArgb)
+                               Assert.Equal(Color.Yellow.ToArgb, Options.OptionChart.Series("a").Color.ToArgb)
+                               Assert.True(Options.OptionChart.Series("a").Points.Count > 1)
+                               Press(Options.cmdColorReset)
+                               Assert.Equal(Color.LightSalmon.ToArgb, Options.OptionChart.Series("a").Color.ToArgb)
+                               Options.OK_Button.PerformClick()
+                           End Sub)
+                 Main.tsbOptions.PerformClick()
+                 Assert.Equal(Color.LightSalmon.ToArgb, Main.cPenForOil.ToArgb)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsTheProductAndVersion()
+        OnUi(Sub()
+                 Dim Main = Start()
+                 WhenModal(Sub(Dialog)
+                               Dim About = DirectCast(Dialog, fAbout)
+                               Assert.Equal("Car's Statistics", About.LabelProductName.Text)
+                               Assert.Contains("Version 1.9", About.LabelVersion.Text)
+                               About.OKButton.PerformClick()
+                           End Sub)
+                 Main.tsbAbout.PerformClick()
+                 Assert.True(File.Exists(Path.Combine(Application.StartupPath, "Manual.rtf")) Or File.Exists(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Manual.rtf")))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WindowsAreArranged()
+        OnUi(Sub()
+                 Dim Main = Start()
+                 NewSection("Ауди")
+                 NewSection("Лада")
+                 Main.tsbTileVertical.PerformClick()
+                 Assert.Equal(Window("Ауди").Height, Window("Лада").Height)
+                 Assert.NotEqual(Window("Ауди").Left, Window("Лада").Left)
+                 Main.tsbTileHorizontal.PerformClick()
+                 Assert.NotEqual(Window("Ауди").Top, Window("Лада").Top)
+                 Main.tsbCascade.PerformClick()
+                 Assert.NotEqual(Window("Ауди").Top, Window("Лада").Top)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RegularPaymentsAreAddedAndPostedWhenDue()
+        OnUi(Sub()
+                 Dim Section = NewSectionWindow()
+                 AddRecord(Section, "Мойка", "300", Day:=Date.Today.AddMonths(-4))
+                 WhenModal(Sub(Dialog)
+                               Dim Payment = DirectCast(Dialog, fAddEditRP)
+                               Payment.ciRecType.Text = "Парковка"
+                               Payment.tbSum.Text = "100"
+                               Payment.dtpStart.Value = Date.Today.AddMonths(-3)
+                               Payment.dtpEnd.Value = Date.Today.AddMonths(3)
+                               Payment.chbAutoPay.Checked = True
+                               Payment.chbActive.Checked = True
+                               Payment.cmdOK.PerformClick()
+                           End Sub)
+                 Section.mnuAddRegularPay.PerformClick()
+                 Assert.True(Main.Enabled)
+                 Assert.Equal("Парковка", Rows("SELECT * FROM LRP1")(0)("RPayName"))
+                 Assert.Equal(1, Section.lvRegularPay.Items.Count)
+                 Dim Posted = Records().Cast(Of DataRow).Where(Function(R) CStr(R("TypePay")) = "Парковка").ToList
+                 Assert.True(Posted.Count >= 3, "posted " & Posted.Count)
+                 Assert.All(Posted, Sub(R) Assert.Equal(100.0, R("SumPay")))
+                 WhenModal(Reply(DialogResult.Yes))
+                 Section.lvRegularPay.Items(0).Focused = True
+                 Section.mnuDeleteRegularPay.PerformClick()
+                 Assert.Equal(0, Rows("SELECT * FROM LRP1").Count)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheStatisticsTreeIsCopiedAndItsExpandedNodesKept()
+        OnUi(Sub()
+                 Dim Section = NewSectionWindow()
+                 AddRecord(Section, "Топливо", "2000", "10500", "40", Day:=Date.Today.AddDays(-20))
+                 AddRecord(Section, "Топливо", "1900", "11000", "38", Day:=Date.Today.AddDays(-10))
+                 AddRecord(Section, "ТО", "8000", "11200")
+                 Dim Tree = Section.tvStatistic
+                 Assert.True(Tree.Nodes.Count > 0)
+                 Section.tcStatistics.SelectedIndex = 1
+                 Tree.Focus()
+                 Section.mnuExpandAll.PerformClick()
+                 Assert.True(Tree.Nodes(0).IsExpanded)
+                 Section.mnuCopyAll.PerformClick()
+                 Assert.Contains("Потрачено всего: 11900", Clipboard.GetText())
+                 Dim Ini As String = Path.Combine(Application.StartupPath, "Ауди.ini")
+                 Assert.Contains("Expanded=" & Tree.Nodes(0).Name, File.ReadAllText(Ini, System.Text.Encoding.Default))
+                 Section.mnuCollapseAll.PerformClick()
+                 Assert.False(Tree.Nodes(0).IsExpanded)
+                 File.Delete(Ini)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheListIsExportedForExcel()
+        OnUi(Sub()
+                 Dim Section = NewSectionWindow()
+                 AddRecord(Section, "Мойка", "300")
+                 AddRecord(Section, "Другое", "150", Name:="Антифриз, зимний")
+                 Dim Table As String = Path.Combine(Environment.CurrentDirectory, "Ауди.csv")
+                 WhenModal(ChooseFile(Table))
+                 Section.tsbExpotExcel.PerformClick()
+                 Dim Lines = File.ReadAllLines(Table, System.Text.Encoding.UTF8)
+                 Assert.Equal(3, Lines.Length)
+                 Assert.StartsWith("""Событие"";""Дата""", Lines(0))
+                 Assert.StartsWith("""Мойка"";", Lines(1))
+                 Assert.StartsWith("""Антифриз, зимний"";", Lines(2))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheShownChartIsSavedAsJpeg()
+        OnUi(Sub()
+                 Dim Section = NewSectionWindow()
+                 For i As Integer = 0 To 3
+                     AddRecord(Section, "Топливо", CStr(1800 + 100 * i), CStr(10500 + 400 * i), "40", Day:=Date.Today.AddDays(10 * (i - 4)))
+                 Next
+                 Main.tsbCharts.PerformClick()
+                 Main.OilPriceTool.PerformClick()
+                 Dim Picture As String = Path.Combine(Environment.CurrentDirectory, "Chart.jpg")
+                 WhenModal(ChooseFile(Picture))
+                 Main.ChartSaveTool.PerformClick()
+                 Using Saved As New Bitmap(Picture)
+                     Assert.Equal(Cars_Statistics.My.MyProject.Forms.fCharts.Chart.Width, Saved.Width)
+                     Assert.Equal(Imaging.ImageFormat.Jpeg, Saved.RawFormat)
+                 End Using
+             End Sub)
+    End Sub
+
+End Class
