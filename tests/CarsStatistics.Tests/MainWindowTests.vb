@@ -14,6 +14,19 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub SectionsMarkedLoadCarOpenAtStart()
+        OnUi(Sub()
+                 Dim Main = Start()
+                 NewSection("Ауди")
+                 NewSection("Лада")
+                 Main.ODUC.CommandText = "UPDATE CarList SET LoadCar = False WHERE NCar = 2"
+                 Main.ODUC.ExecuteNonQuery()
+                 Main.NewStartLoad()
+                 Assert.Equal({"Ауди"}, Main.MdiChildren.Where(Function(F) Not F.IsDisposed).Select(Function(F) F.Text))
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub NewSectionMakesItsTablesAndOpensItsWindow()
         OnUi(Sub()
             Dim Main = Start()

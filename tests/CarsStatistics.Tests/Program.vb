@@ -20,8 +20,8 @@ Module Program
         If Marshal Is Nothing Then
             Dim Ready As New ManualResetEvent(False)
             Dim UiThread As New Thread(Sub()
-                                           ' Mono's MDI sends a paint to a child window already disposed; it is
-                                           ' kept here instead of ending the run.
+                                           ' As the program's start does (My Project\Application.Designer.vb):
+                                           ' Mono's MDI paints a section window already disposed.
                                            AddHandler Application.ThreadException, Sub(Sender, E) UiErrors.Add(E.Exception)
                                            Marshal = New Control
                                            Marshal.CreateControl()
