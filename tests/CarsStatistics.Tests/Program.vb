@@ -36,19 +36,30 @@ Module Program
         End If
         Dim Failure As Exception = Nothing
         ModalFailures.Clear()
-        Marshal.Invoke(Sub()
+        Dim Done As IAsyncResult = Marshal.BeginInvoke(New Action(Sub()
                            Try
                                Body()
                                If ModalFailures.Count > 0 Then Failure = ModalFailures(0)
                            Catch ex As Exception
                                Failure = ex
                            End Try
-                       End Sub)
+                       End Sub))
+        ' A window left waiting for an answer fails the run instead of holding it.
+        If Not Done.AsyncWaitHandle.WaitOne(TimeSpan.FromMinutes(2)) Then Throw New TimeoutException("A window waits for an answer: " & Shown.LastOrDefault)
         If Failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(Failure).Throw()
     End Sub
 
     ''' <summary>A new working folder holding a fresh copy of the shipped cs.bd.</summary>
     Public Function NewFolder(Optional ByVal WithDataBase As Boolean = True) As String
+        ' The previous test's folder goes, its database closed by Start.
+        If Environment.CurrentDirectory.Contains("cs-tests-") Then
+            Dim Previous As String = Environment.CurrentDirectory
+            Environment.CurrentDirectory = Path.GetTempPath()
+            Try
+                Directory.Delete(Previous, True)
+            Catch ex As IOException
+            End Try
+        End If
         Dim Folder As String = Path.Combine(Path.GetTempPath(), "cs-tests-" & Guid.NewGuid.ToString("N"))
         Directory.CreateDirectory(Folder)
         If WithDataBase Then File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "cs.bd"), Path.Combine(Folder, "cs.bd"))
@@ -88,21 +99,29 @@ Module Program
     Public Sub WhenModal(ByVal ParamArray Actions() As Action(Of Form))
         Dim Queue As New Queue(Of Action(Of Form))(Actions)
         Dim Ticker As New System.Windows.Forms.Timer With {.Interval = 50}
+        Dim Handled As Form = Nothing, LastAction As Action(Of Form) = Nothing, Waited As Integer
+        Dim Run = Sub(Action As Action(Of Form), Modal As Form)
+                      Try
+                          Action(Modal)
+                      Catch ex As Exception
+                          ' A failed check inside a dialog fails the test, not the dialog's loop.
+                          ModalFailures.Add(ex)
+                          Modal.DialogResult = DialogResult.Cancel
+                      End Try
+                  End Sub
         AddHandler Ticker.Tick, Sub()
-                                    For Each Modal As Form In Application.OpenForms.Cast(Of Form).Reverse.ToList
-                                        If Modal.Modal AndAlso Modal.Visible AndAlso Queue.Count > 0 Then
-                                            Shown.Add(Modal.Text & ": " & String.Join(" ", AllText(Modal)))
-                                            Try
-                                                Queue.Dequeue()(Modal)
-                                            Catch ex As Exception
-                                                ' A failed check inside a dialog fails the test, not the dialog's loop.
-                                                ModalFailures.Add(ex)
-                                                Modal.DialogResult = DialogResult.Cancel
-                                            End Try
-                                            Exit For
-                                        End If
-                                    Next
-                                    If Queue.Count = 0 Then Ticker.Dispose()
+                                    Dim Top As Form = Application.OpenForms.Cast(Of Form).Reverse.FirstOrDefault(Function(F) F.Modal AndAlso F.Visible)
+                                    If Top IsNot Nothing AndAlso Top Is Handled Then
+                                        ' A dialog that is not ready yet ignores its answer; it gets it again.
+                                        Waited += 1
+                                        If Waited Mod 20 = 0 Then Run(LastAction, Top)
+                                    ElseIf Top IsNot Nothing AndAlso Queue.Count > 0 Then
+                                        Shown.Add(Top.Text & ": " & String.Join(" ", AllText(Top)))
+                                        Handled = Top : LastAction = Queue.Dequeue() : Waited = 0
+                                        Run(LastAction, Top)
+                                    ElseIf Queue.Count = 0 Then
+                                        Ticker.Dispose()
+                                    End If
                                 End Sub
         Tickers.Add(Ticker)
         Ticker.Start()
