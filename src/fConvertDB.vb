@@ -84,7 +84,7 @@ Public Class fConvertDB
                         ' A stored version lower than CurrVerCS closes the dialog without calling
                         ' UpdateDataBase19. An equal or higher version leaves the dialog open with
                         ' its text unchanged.
-                        Me.Dispose()
+                        Me.DialogResult = DialogResult.OK : Me.Dispose()
                     End If
                 End If
 
