@@ -77,7 +77,7 @@ Public Class fCharts
     ''' </summary>
     Private Sub fCharts_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         EndLoad = False
-        Me.MdiParent = mfMain
+        If Me.MdiParent IsNot mfMain Then Me.MdiParent = mfMain
         ' The chart stays hidden, and saving stays off, until a draw routine has filled it.
         Chart.Visible = False
         mfMain.ChartSaveTool.Enabled = False

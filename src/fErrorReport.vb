@@ -3,7 +3,7 @@ Imports System.IO
 Public Class fErrorReport
 
     Private Sub fErrorReport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
-        Me.MdiParent = mfMain
+        If Me.MdiParent IsNot mfMain Then Me.MdiParent = mfMain
         lblWait.Visible = True
         tbErrorReport.Visible = False
         tslVersion.Text = "Car's Statistics v." & (My.Application.Info.Version.Major) & "." & (My.Application.Info.Version.Minor)

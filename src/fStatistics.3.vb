@@ -80,7 +80,7 @@ Partial Public Class fStatistics
         CarTable = mfMain.CurrentCarTable
         CarRow = mfMain.CurrentCarRow
 
-        Me.MdiParent = mfMain
+        If Me.MdiParent IsNot mfMain Then Me.MdiParent = mfMain
 
         scStstistics.SplitterDistance = 0
         tsbAllRec.Checked = True

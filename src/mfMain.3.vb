@@ -124,6 +124,7 @@ Minimize:
                     CurrentCarRow = ncol
                     CurrentCarName = dsOptions.Tables("CarList").Rows(ncol).Item("NameCar")
                     Dim NewGraph As New fStatistics
+                    NewGraph.MdiParent = Me
                     NewGraph.Show()
                     NewGraph.Focus()
 
@@ -235,6 +236,7 @@ Minimize:
     End Sub
 
     Private Sub tsslErrors_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsslErrors.Click
+        fErrorReport.MdiParent = Me
         fErrorReport.Show()
 
         fErrorReport.Focus()
@@ -382,15 +384,16 @@ Reconnect:
 
         'проверяем открыта ли форма
         For i = 0 To Me.MdiChildren.Length - 1
-            ' A window titled with the car name already exists, so it gets focus instead of a
+            ' A window titled with the car name already exists, so it is activated instead of a
             ' second window.
             If Me.MdiChildren(i).Text = txtC Then
-                Me.MdiChildren(i).Focus()
+                Me.MdiChildren(i).Activate()
                 Exit Sub
             End If
         Next
 
         WId = New fStatistics
+        WId.MdiParent = Me
         WId.Show()
         WId.Focus()
     End Sub

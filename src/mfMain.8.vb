@@ -410,10 +410,11 @@ Partial Public Class mfMain
         Else
             For i As Integer = 0 To Me.MdiChildren.Length - 1 'Проверка на подчиненные окна
                 If Me.MdiChildren(i).Text = "Графики" Then
-                    Me.MdiChildren(i).Focus()
+                    Me.MdiChildren(i).Activate()
                     Exit Sub
                 End If
             Next
+            fCharts.MdiParent = Me
             fCharts.Show()
             fCharts.Focus()
         End If

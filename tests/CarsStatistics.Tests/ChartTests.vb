@@ -45,6 +45,22 @@ Public Class ChartTests
                      Assert.False(Cars_Statistics.My.MyProject.Forms.fCharts.lblNoCharts.Visible, Tool.Text)
                      Assert.True(Cars_Statistics.My.MyProject.Forms.fCharts.Chart.Series(0).Points.Count > 1, Tool.Text)
                  Next
+                 ' The last chart shows in the window on the screen, not in a copy of it behind.
+                 Dim Shown As Control = Cars_Statistics.My.MyProject.Forms.fCharts.Chart
+                 For i As Integer = 1 To 20
+                     Application.DoEvents()
+                     Threading.Thread.Sleep(20)
+                 Next
+                 Dim Area As Rectangle = Shown.RectangleToScreen(Shown.ClientRectangle)
+                 Dim Screen As New Bitmap(Area.Width, Area.Height)
+                 Graphics.FromImage(Screen).CopyFromScreen(Area.Location, Point.Empty, Area.Size)
+                 Dim Back As Integer = 0
+                 For x As Integer = 0 To Area.Width - 1 Step 4
+                     For y As Integer = 0 To Area.Height - 1 Step 4
+                         If Screen.GetPixel(x, y).ToArgb = Main.cPenForBack.ToArgb Then Back += 1
+                     Next
+                 Next
+                 Assert.True(Back > (Area.Width \ 4) * (Area.Height \ 4) \ 2, "chart background on screen: " & Back)
                  Dim Picture As String = Path.Combine(Environment.CurrentDirectory, "Chart.jpg")
                  Main.SFD.InitialDirectory = Environment.CurrentDirectory
                  WhenModal(Reply(DialogResult.Cancel))

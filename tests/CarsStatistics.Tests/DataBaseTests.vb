@@ -83,6 +83,10 @@ Public Class DataBaseTests
                  Assert.Equal("Ауди", Main.tssbCars.Text)
                  Assert.NotNull(Main.tssbCars.DropDownItems(0).Image)
                  Assert.Null(Main.tssbCars.DropDownItems(1).Image)
+                 ' An open section comes to the front.
+                 Main.tssbCars.DropDownItems(1).PerformClick()
+                 Application.DoEvents()
+                 Assert.Same(Window("Лада"), Main.ActiveMdiChild)
              End Sub)
     End Sub
 

@@ -167,4 +167,20 @@ Public Class SectionWindowTests
              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ASectionClosedMaximisedReopensMaximised()
+        OnUi(Sub()
+                 Dim Section = NewSectionWindow()
+                 Section.WindowState = FormWindowState.Maximized
+                 Section.Close()
+                 Assert.Equal(CInt(FormWindowState.Maximized), Rows("SELECT * FROM CarList")(0)("FullWin"))
+                 Main.tssbCars.DropDownItems(0).PerformClick()
+                 Application.DoEvents()
+                 Dim Reopened = Window("Ауди")
+                 Assert.NotSame(Section, Reopened)
+                 Assert.Equal(FormWindowState.Maximized, Reopened.WindowState)
+                 Assert.Same(Reopened, Main.ActiveMdiChild)
+             End Sub)
+    End Sub
+
 End Class
