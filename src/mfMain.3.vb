@@ -269,7 +269,7 @@ Minimize:
                     If NoBase = True Then Exit Sub
                     NoMess = True
                 Else
-                    If .FileName = Application.StartupPath + "\cs.bd" Then
+                    If .FileName = IO.Path.Combine(Application.StartupPath, "cs.bd") Then
                         MsgBox("Этот файл уже загружен!", MsgBoxStyle.Critical, "Ошибка!")
                         ' Picking the live file shows the dialog again.
                         Continue Do
@@ -292,9 +292,6 @@ Minimize:
 
 
         Me.WindowState = FormWindowState.Minimized   '13 Сворачивание окна
-        ' False makes NewStartLoad skip closing child windows and blocks car-button clicks while
-        ' it runs.
-        LoadEndYN = False
         NewStartLoad()
 
         If NoMess = False Then MsgBox("База данных считана успешно!", _
@@ -316,7 +313,7 @@ Minimize:
                 .FileName = "cs_" + Format(Date.Now, "").Replace(":", "-") + "_" + ".bd"
                 ' Cancel skips the copy but still reconnects.
                 If .ShowDialog = Windows.Forms.DialogResult.Cancel Then GoTo Reconnect
-                If .FileName = Application.StartupPath + "\cs.bd" Then
+                If .FileName = IO.Path.Combine(Application.StartupPath, "cs.bd") Then
                     MsgBox("Нельзя записать файл сам в себя!", MsgBoxStyle.Critical, "Ошибка!")
                 Else
                     Exit Do
@@ -362,7 +359,7 @@ Reconnect:
     Private Sub tssbCars_ButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tssbCars.ButtonClick
         If LoadEndYN = False Then Exit Sub
 
-        If tssbCars.Text = "Список пуст!" Then Exit Sub
+        If tssbCars.Text = "Список пуст!" Or tssbCars.Text = "Разделы" Then Exit Sub
         LoadFormFromList(tssbCars.Text)
 
     End Sub

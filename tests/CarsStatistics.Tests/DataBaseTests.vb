@@ -90,4 +90,21 @@ Public Class DataBaseTests
              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub TheSectionsButtonWithNoSectionChosenOpensNothing()
+        OnUi(Sub()
+                 Dim Main = Start()
+                 NewSection("Ауди")
+                 Window("Ауди").Dispose()
+                 ' As a start with no section marked LoadCar leaves the button.
+                 Main.tssbCars.Text = "Разделы"
+                 Dim Log As String = Path.Combine(Application.StartupPath, "cs.err")
+                 Dim Logged As String = File.ReadAllText(Log, System.Text.Encoding.Default)
+                 Main.tssbCars.PerformButtonClick()
+                 Application.DoEvents()
+                 Assert.Empty(Main.MdiChildren.Where(Function(F) Not F.IsDisposed))
+                 Assert.Equal(Logged, File.ReadAllText(Log, System.Text.Encoding.Default))
+             End Sub)
+    End Sub
+
 End Class

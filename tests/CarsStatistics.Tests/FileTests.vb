@@ -28,6 +28,33 @@ Public Class FileTests
                  Assert.Equal(3, Shown.Count)
                  Assert.Equal({"Ауди"}, Rows("SELECT * FROM CarList").Cast(Of DataRow).Select(Function(R) CStr(R("NameCar"))))
                  Assert.Equal(1, Main.tssbCars.DropDownItems.Count)
+                 Assert.Equal({"Ауди"}, Main.MdiChildren.Where(Function(F) Not F.IsDisposed).Select(Function(F) F.Text))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheLiveDataBaseIsNeitherOpenedNorSavedOverItself()
+        OnUi(Sub()
+                 Dim Main = Start()
+                 NewSection("Ауди")
+                 ' The program's own cs.bd, beside it, as the dialogs name it.
+                 Dim Live As String = Path.Combine(Application.StartupPath, "cs.bd")
+                 File.Delete(Live)
+                 Shown.Clear()
+                 WhenModal(ChooseFile(Live), Reply(DialogResult.OK), Reply(DialogResult.Cancel))
+                 Main.tsbSaveDB.PerformClick()
+                 ' "Нельзя записать файл сам в себя!", then the dialog again.
+                 Assert.Equal("Ошибка!: OK", Shown(1))
+                 Assert.StartsWith("Save As", Shown(2))
+                 Assert.False(File.Exists(Live))
+                 File.Copy("cs.bd", Live)
+                 WhenModal(Reply(DialogResult.Yes), ChooseFile(Live), Reply(DialogResult.OK), Reply(DialogResult.Cancel))
+                 Main.tsbOpenDB.PerformClick()
+                 ' "Этот файл уже загружен!", then the dialog again.
+                 Assert.Equal("Ошибка!: OK", Shown(5))
+                 Assert.StartsWith("Open", Shown(6))
+                 File.Delete(Live)
+                 Assert.Equal(1, Rows("SELECT * FROM CarList").Count)
              End Sub)
     End Sub
 
