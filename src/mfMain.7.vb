@@ -256,6 +256,8 @@ Partial Public Class mfMain
     End Sub
 
     Private Sub ChecktbOil()
+        ' Mono's TrackBar keeps a Value above a lowered Maximum, where .NET's pulls it down.
+        If tbOilPrice.Value > tbOilPrice.Maximum Then tbOilPrice.Value = tbOilPrice.Maximum
         ' A Maximum below 2 means the load set the range to 0..0 for one row or none.
         If tbOilPrice.Maximum < 2 Then
             MiniChart1.Series.Clear()
@@ -271,6 +273,7 @@ Partial Public Class mfMain
     End Sub
 
     Private Sub ChecktbKM()
+        If tbKMPrice.Value > tbKMPrice.Maximum Then tbKMPrice.Value = tbKMPrice.Maximum
         If tbKMPrice.Maximum < 2 Then
             MiniChart2.Series.Clear()
             tbKMPrice.Enabled = False

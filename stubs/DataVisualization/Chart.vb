@@ -39,8 +39,10 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Public Property Palette As ChartColorPalette
 
         Public Sub New()
-            SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw Or ControlStyles.UserPaint, True)
+            ' Not double-buffered: Mono's buffer went on showing the drawing before the last change.
+            SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.ResizeRedraw Or ControlStyles.UserPaint, True)
             BackColor = Color.White
+            ChartAreas.Owner = Me : Series.Owner = Me : Legends.Owner = Me
         End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
@@ -136,6 +138,8 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             Dim ToY = Function(Y As Double) CSng(Plot.Bottom - (Y - MinY) / (MaxY - MinY) * Plot.Height)
             Using GridPen As New Pen(Area.AxisY.MajorGrid.LineColor), LabelBrush As New SolidBrush(Area.AxisY.LabelStyle.ForeColor)
                 For i As Integer = 0 To 4
+                    ' With no points there is no scale.
+                    If DataMinY > DataMaxY Then Exit For
                     Dim Y As Double = MinY + (MaxY - MinY) * i / 4
                     G.DrawLine(GridPen, Plot.Left, ToY(Y), Plot.Right, ToY(Y))
                     If Area.AxisY.LabelStyle.Enabled Then G.DrawString(CStr(Math.Round(Y, 2)), Area.AxisY.LabelStyle.Font, LabelBrush, 2, ToY(Y) - 6)
@@ -243,8 +247,36 @@ Namespace System.Windows.Forms.DataVisualization.Charting
         Public Property BackColor As Color = Color.White
     End Class
 
-    Public Class ChartNamedElementCollection(Of T)
+    ''' <summary>Elements of a chart, which repaints when they are added, removed or cleared.</summary>
+    Public Class ChartElementCollection(Of T)
         Inherits ObjectModel.Collection(Of T)
+
+        Friend Owner As Control
+
+        Protected Overrides Sub InsertItem(ByVal Index As Integer, ByVal Item As T)
+            MyBase.InsertItem(Index, Item)
+            ' A series' points repaint the chart that holds it.
+            If TypeOf Item Is Series Then CType(CObj(Item), Series).Points.Owner = Owner
+            Changed()
+        End Sub
+
+        Protected Overrides Sub RemoveItem(ByVal Index As Integer)
+            MyBase.RemoveItem(Index)
+            Changed()
+        End Sub
+
+        Protected Overrides Sub ClearItems()
+            MyBase.ClearItems()
+            Changed()
+        End Sub
+
+        Private Sub Changed()
+            If Owner IsNot Nothing Then Owner.Invalidate()
+        End Sub
+    End Class
+
+    Public Class ChartNamedElementCollection(Of T)
+        Inherits ChartElementCollection(Of T)
 
         Default Public Overloads ReadOnly Property Item(ByVal Name As String) As T
             Get
@@ -277,7 +309,7 @@ Namespace System.Windows.Forms.DataVisualization.Charting
     End Class
 
     Public Class DataPointCollection
-        Inherits ObjectModel.Collection(Of DataPoint)
+        Inherits ChartElementCollection(Of DataPoint)
 
         Public Function AddXY(ByVal XValue As Object, ByVal ParamArray YValue As Object()) As Integer
             Dim Y(YValue.Length - 1) As Double

@@ -34,6 +34,30 @@ Public Class ChartTests
     End Sub
 
     <Fact>
+    Public Sub TheSliderFollowsAShortListAndRedrawsItsChart()
+        OnUi(Sub()
+                 Dim Section = SectionWithFills()
+                 If Not Main.tsbMiniShow.Checked Then Main.tsbMiniShow.PerformClick()
+                 Main.MiniOilData = "Стоимость литра топлива"
+                 ' As a start leaves the slider (10 of 500), then the section with nine fills comes forward.
+                 Main.tbOilPrice.Maximum = 500
+                 Main.tbOilPrice.Value = 10
+                 Main.MiniChoice()
+                 Assert.Equal(9, Main.tbOilPrice.Value)
+                 Assert.Equal("Стоимость литра топлива за последние 9 записей", Main.lblMiniOilQ.Text)
+                 Assert.Equal(9, Main.MiniChart1.Series("a").Points.Count)
+                 Application.DoEvents()
+                 Dim Painted As Integer = 0
+                 AddHandler Main.MiniChart1.Paint, Sub() Painted += 1
+                 Main.tbOilPrice.Value = 5
+                 Press(Main.tbOilPrice, "OnScroll")
+                 Application.DoEvents()
+                 Assert.Equal(5, Main.MiniChart1.Series("a").Points.Count)
+                 Assert.True(Painted > 0, "the chart was not redrawn")
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub TheChartWindowDrawsEachChartAndSavesIt()
         OnUi(Sub()
                  Dim Section = SectionWithFills()
