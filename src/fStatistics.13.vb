@@ -50,7 +50,7 @@ Partial Public Class fStatistics
     End Sub
 
     Private Sub bOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bOK.Click
-        ' Enter reaches this button from anywhere in the window; with the panel closed it does nothing.
+        ' Enter reaches this button from anywhere in the window but the list; with the panel closed it does nothing.
         If AddEdit = "Normal" Then Exit Sub
         SaveOK = False
         SaveList()
@@ -100,10 +100,17 @@ Partial Public Class fStatistics
     End Sub
 
     Private Sub lvHistory_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvHistory.DoubleClick
+        ' The list has turned the record's check box on the double-click too; the edit turns it back.
+        If lvHistory.FocusedItem IsNot Nothing Then lvHistory.FocusedItem.Checked = Not lvHistory.FocusedItem.Checked
         tsbEditRec.PerformClick()
     End Sub
 
-    Private Sub lvHistory_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles lvHistory.KeyUp
+    Private Sub lvHistory_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles lvHistory.PreviewKeyDown
+        ' Enter on the list is the list's own key (lvHistory_KeyDown), not the window's OK button.
+        If e.KeyCode = Keys.Enter Then e.IsInputKey = True
+    End Sub
+
+    Private Sub lvHistory_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles lvHistory.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter
                 tsbEditRec.PerformClick()

@@ -86,6 +86,7 @@ Partial Public Class fStatistics
         tsbAllRec.Checked = True
 
         tvStatistic.ImageList = mfMain.ilHistory
+        lvHistory.SmallImageList = mfMain.ilHistory
 
         LoadList()
         LoadOtherList()

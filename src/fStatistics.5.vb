@@ -210,7 +210,8 @@ Partial Public Class fStatistics
             End If
 
             ' All totals above are taken over every row before any filter runs. The toolbar
-            ' filters below only decide which rows are shown.
+            ' filters below only decide which rows are shown. The first fill has no previous one.
+            PRun = 0
             For TLV = 0 To TLV1
                 CheckIfPages = True
 

@@ -21,6 +21,11 @@ Partial Public Class fStatistics
         tvStatistic.SelectedNode = ClickedItem
     End Sub
 
+    Private Sub tvStatistic_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tvStatistic.MouseDown
+        ' Under Mono the context menu opens before NodeMouseClick; the right button selects the node at once.
+        If e.Button = MouseButtons.Right AndAlso tvStatistic.GetNodeAt(e.Location) IsNot Nothing Then tvStatistic.SelectedNode = tvStatistic.GetNodeAt(e.Location)
+    End Sub
+
     Private Sub ContextMenuTree_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles cmTree.Opening
         ' Copying is offered only for a leaf node.
         If tvStatistic.SelectedNode.Nodes.Count = 0 Then

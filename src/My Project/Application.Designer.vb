@@ -2,6 +2,11 @@ Namespace My
 
     Partial Friend Class MyApplication
 
+        Public Sub New()
+            MyBase.New(Global.Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
+            Me.EnableVisualStyles = True
+        End Sub
+
         Protected Overrides Sub OnCreateMainForm()
             AddHandler System.Windows.Forms.Application.ThreadException, AddressOf OnThreadException
             Me.MainForm = Global.Cars_Statistics.mfMain

@@ -21,8 +21,9 @@ Module Program
             Dim Ready As New ManualResetEvent(False)
             Dim UiThread As New Thread(Sub()
                                            ' As the program's start does (My Project\Application.Designer.vb):
-                                           ' Mono's MDI paints a section window already disposed.
+                                           ' Mono's MDI paints a section window already disposed; visual styles on.
                                            AddHandler Application.ThreadException, Sub(Sender, E) UiErrors.Add(E.Exception)
+                                           Application.EnableVisualStyles()
                                            Marshal = New Control
                                            Marshal.CreateControl()
                                            Main = Cars_Statistics.My.MyProject.Forms.mfMain

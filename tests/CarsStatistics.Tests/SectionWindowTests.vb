@@ -183,4 +183,79 @@ Public Class SectionWindowTests
              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ADoubleClickEditsAndLeavesTheMark()
+        OnUi(Sub()
+                 Dim Section = NewSectionWindow()
+                 AddRecord(Section, "Мойка", "300")
+                 ' The list's own mouse handling, as a user's double-click on the record reaches it.
+                 Dim Items = DirectCast(GetType(ListView).GetField("item_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Section.lvHistory), Control)
+                 Dim Label As Rectangle = Section.lvHistory.Items(0).GetBounds(ItemBoundsPortion.Label)
+                 Dim Click As New MouseEventArgs(MouseButtons.Left, 2, Label.X + 5, Label.Y + Label.Height \ 2, 0)
+                 Press(Items, "OnMouseDown", Click)
+                 Press(Items, "OnMouseUp", Click)
+                 Assert.Equal(268, Section.scStstistics.SplitterDistance)
+                 Assert.Equal("Мойка", Section.ciRecType.Text)
+                 Assert.True(Section.lvHistory.Items(0).Checked)
+                 Assert.True(Records()(0)("CheckCharts"))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EnterOnTheListEditsAndEnterInThePanelSaves()
+        OnUi(Sub()
+                 Dim Section = NewSectionWindow()
+                 AddRecord(Section, "Мойка", "300", "10000")
+                 ' The key as the message loop hands it on: first to the window's dialog keys, then to the list.
+                 Dim Enter = Sub(Target As Control)
+                                 Dim Key As Message = Message.Create(Target.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero)
+                                 If Target.PreProcessControlMessage(Key) <> PreProcessControlState.MessageProcessed Then GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Target, {Key})
+                             End Sub
+                 Section.lvHistory.Items(0).Focused = True
+                 Section.lvHistory.Focus()
+                 Enter(Section.lvHistory)
+                 Assert.Equal(268, Section.scStstistics.SplitterDistance)
+                 Assert.Equal("300", Section.tbSum.Text)
+                 Section.tbSum.Text = "350"
+                 Enter(Section.tbSum)
+                 Assert.Equal(0, Section.scStstistics.SplitterDistance)
+                 Assert.Equal(350.0, Records()(0)("SumPay"))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheTreesMenuActsOnTheRightClickedNode()
+        OnUi(Sub()
+                 Dim Section = NewSectionWindow()
+                 AddRecord(Section, "Мойка", "300")
+                 Section.tcStatistics.SelectedIndex = 1
+                 Application.DoEvents()
+                 Dim Tree = Section.tvStatistic
+                 Dim Leaf As TreeNode = Tree.Nodes.Cast(Of TreeNode).First(Function(N) N.Nodes.Count = 0)
+                 Dim Branch As TreeNode = Tree.Nodes.Cast(Of TreeNode).First(Function(N) N.Nodes.Count > 0)
+                 Dim RightClick = Sub(Node As TreeNode)
+                                      Press(Tree, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, Node.Bounds.X + 2, Node.Bounds.Y + 2, 0))
+                                      Press(Section.cmTree, "OnOpening", New ComponentModel.CancelEventArgs)
+                                  End Sub
+                 Tree.SelectedNode = Branch
+                 RightClick(Leaf)
+                 Assert.True(Section.mnuCopySelect.Enabled)
+                 Section.mnuCopySelect.PerformClick()
+                 Assert.Equal(Leaf.Text, Clipboard.GetText())
+                 RightClick(Branch)
+                 Assert.False(Section.mnuCopySelect.Enabled)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheFirstFillHasNoConsumptionFromLaterFills()
+        OnUi(Sub()
+                 Dim Section = NewSectionWindow()
+                 AddRecord(Section, "Топливо", "2000", "10000", "40", Day:=Date.Today.AddDays(-10))
+                 AddRecord(Section, "Топливо", "1800", "10500", "35", Day:=Date.Today)
+                 Dim Consumption = Section.lvHistory.Items.Cast(Of ListViewItem).Select(Function(I) I.SubItems(5).Text).ToArray
+                 Assert.Equal({"0", "8"}, Consumption)
+             End Sub)
+    End Sub
+
 End Class
