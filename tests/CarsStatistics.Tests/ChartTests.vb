@@ -70,21 +70,28 @@ Public Class ChartTests
                      Assert.True(Cars_Statistics.My.MyProject.Forms.fCharts.Chart.Series(0).Points.Count > 1, Tool.Text)
                  Next
                  ' The last chart shows in the window on the screen, not in a copy of it behind.
-                 Dim Shown As Control = Cars_Statistics.My.MyProject.Forms.fCharts.Chart
+                 Dim Shown = Cars_Statistics.My.MyProject.Forms.fCharts.Chart
                  For i As Integer = 1 To 20
                      Application.DoEvents()
                      Threading.Thread.Sleep(20)
                  Next
-                 Dim Area As Rectangle = Shown.RectangleToScreen(Shown.ClientRectangle)
+                 ' The part of it that the main window's client area shows.
+                 Dim Client As MdiClient = Main.Controls.OfType(Of MdiClient).First
+                 Dim Area As Rectangle = Rectangle.Intersect(Shown.RectangleToScreen(Shown.ClientRectangle), Client.RectangleToScreen(Client.ClientRectangle))
+                 Assert.True(Area.Width > 100 And Area.Height > 100, "chart area on screen: " & Area.ToString)
+                 Dim Origin As Point = Shown.PointToClient(Area.Location)
                  Dim Screen As New Bitmap(Area.Width, Area.Height)
                  Graphics.FromImage(Screen).CopyFromScreen(Area.Location, Point.Empty, Area.Size)
-                 Dim Back As Integer = 0
-                 For x As Integer = 0 To Area.Width - 1 Step 4
-                     For y As Integer = 0 To Area.Height - 1 Step 4
-                         If Screen.GetPixel(x, y).ToArgb = Main.cPenForBack.ToArgb Then Back += 1
+                 Shown.SaveImage("Own.png", System.Drawing.Imaging.ImageFormat.Png)
+                 Dim Differ As Integer = 0
+                 Using Own As New Bitmap("Own.png")
+                     For x As Integer = 0 To Area.Width - 1 Step 4
+                         For y As Integer = 0 To Area.Height - 1 Step 4
+                             If Screen.GetPixel(x, y).ToArgb <> Own.GetPixel(Origin.X + x, Origin.Y + y).ToArgb Then Differ += 1
+                         Next
                      Next
-                 Next
-                 Assert.True(Back > (Area.Width \ 4) * (Area.Height \ 4) \ 2, "chart background on screen: " & Back)
+                 End Using
+                 Assert.True(Differ < (Area.Width \ 4) * (Area.Height \ 4) \ 10, "pixels unlike the chart on screen: " & Differ)
                  Dim Picture As String = Path.Combine(Environment.CurrentDirectory, "Chart.jpg")
                  Main.SFD.InitialDirectory = Environment.CurrentDirectory
                  WhenModal(Reply(DialogResult.Cancel))
