@@ -23,7 +23,8 @@ Partial Public Class fStatistics
 
     Private Sub tvStatistic_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles tvStatistic.MouseDown
         ' Under Mono the context menu opens before NodeMouseClick; the right button selects the node at once.
-        If e.Button = MouseButtons.Right AndAlso tvStatistic.GetNodeAt(e.Location) IsNot Nothing Then tvStatistic.SelectedNode = tvStatistic.GetNodeAt(e.Location)
+        Dim Clicked As TreeNode = tvStatistic.GetNodeAt(e.Location)
+        If e.Button = MouseButtons.Right AndAlso Clicked IsNot Nothing Then tvStatistic.SelectedNode = Clicked
     End Sub
 
     Private Sub ContextMenuTree_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles cmTree.Opening

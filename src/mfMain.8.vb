@@ -416,7 +416,7 @@ Partial Public Class mfMain
             Next
             fCharts.MdiParent = Me
             fCharts.Show()
-            fCharts.Focus()
+            fCharts.Activate()
         End If
     End Sub
     ''' <summary>
