@@ -63,7 +63,7 @@ Partial Public Class fStatistics
                 If autoRP = False Then
                     txtString = "Добавить запись:" & ControlChars.CrLf & lvRegularPayMember & _
                     " от " & stNowDate & "?"
-                    If MsgBox(txtString, vbYesNo, "Регулярный платеж") = MsgBoxResult.No Then
+                    If MsgBox(txtString, vbYesNo, "Регулярный платеж") <> MsgBoxResult.Yes Then
                         ' Declining skips only the insert. The walk still advances to the next
                         ' period.
                         GoTo p2
@@ -125,7 +125,7 @@ p2:
         ' The next run still skips those periods because the record check finds them.
         If autoRP = False Then
             txtString = "Обновить последнюю дату заполнения?"
-            If MsgBox(txtString, vbYesNo, "Регулярный платеж") = MsgBoxResult.No Then
+            If MsgBox(txtString, vbYesNo, "Регулярный платеж") <> MsgBoxResult.Yes Then
                 Exit Sub
             End If
         End If
@@ -184,7 +184,7 @@ p2:
                 If autoRP = False Then
                     txtString = "Добавить запись:" & ControlChars.CrLf & lvRegularPayMember & _
                     " от " & stNowDate & "?"
-                    If MsgBox(txtString, vbYesNo, "Регулярный платеж") = MsgBoxResult.No Then
+                    If MsgBox(txtString, vbYesNo, "Регулярный платеж") <> MsgBoxResult.Yes Then
                         GoTo p3
                     End If
                 End If
@@ -227,7 +227,7 @@ p3:
         Loop
         If autoRP = False Then
             txtString = "Обновить последнюю дату заполнения?"
-            If MsgBox(txtString, vbYesNo, "Регулярный платеж") = MsgBoxResult.No Then
+            If MsgBox(txtString, vbYesNo, "Регулярный платеж") <> MsgBoxResult.Yes Then
                 Exit Sub
             End If
         End If
@@ -297,7 +297,7 @@ p3:
                 If autoRP = False Then
                     txtString = "Добавить запись:" & ControlChars.CrLf & lvRegularPayMember & _
                     " от " & stNowDate & "?"
-                    If MsgBox(txtString, vbYesNo, "Регулярный платеж") = MsgBoxResult.No Then
+                    If MsgBox(txtString, vbYesNo, "Регулярный платеж") <> MsgBoxResult.Yes Then
                         GoTo p4
                     End If
                 End If
@@ -340,7 +340,7 @@ p4:
         Loop
         If autoRP = False Then
             txtString = "Обновить последнюю дату заполнения?"
-            If MsgBox(txtString, vbYesNo, "Регулярный платеж") = MsgBoxResult.No Then
+            If MsgBox(txtString, vbYesNo, "Регулярный платеж") <> MsgBoxResult.Yes Then
                 Exit Sub
             End If
         End If

@@ -56,7 +56,7 @@ Partial Public Class fStatistics
             If isNewData <= 0 Then
                 If autoRP = False Then
                     txtString = "Добавить запись:" & vbCrLf & NameRP & " от " & Date3 & "?"
-                    If MsgBox(txtString, MsgBoxStyle.YesNo, "Регулярный платеж") = MsgBoxResult.No Then
+                    If MsgBox(txtString, MsgBoxStyle.YesNo, "Регулярный платеж") <> MsgBoxResult.Yes Then
                         ' A declined entry still advances to the next half-year, but DateLastPay
                         ' stays where it was.
                         GoTo 2
@@ -110,7 +110,7 @@ Partial Public Class fStatistics
         '-------------------------------
         If autoRP = False Then
             txtString = "Обновить последнюю дату заполнения?"
-            If MsgBox(txtString, MsgBoxStyle.YesNo, "Регулярный платеж") = MsgBoxResult.No Then
+            If MsgBox(txtString, MsgBoxStyle.YesNo, "Регулярный платеж") <> MsgBoxResult.Yes Then
                 Exit Sub
             End If
         End If

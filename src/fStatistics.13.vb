@@ -79,7 +79,7 @@ Partial Public Class fStatistics
     Private Sub tsbDeleteRec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbDeleteRec.Click
         If lvHistory.FocusedItem Is Nothing OrElse lvHistory.FocusedItem.Tag Is Nothing Then Exit Sub
         ' No is the default button, so pressing Enter does not delete.
-        If System.Windows.Forms.MessageBox.Show("Удалить запись?", "Удаление записи...", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.No Then Exit Sub
+        If System.Windows.Forms.MessageBox.Show("Удалить запись?", "Удаление записи...", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then Exit Sub
         mfMain.ODDA.UpdateCommand = mfMain.ODUC
         mfMain.ODDA.UpdateCommand.CommandText = "DELETE FROM " & CarTable.ToString & " WHERE NumberPay = ?"
         mfMain.ODDA.UpdateCommand.Connection = mfMain.ODC

@@ -414,7 +414,7 @@ Partial Public Class fStatistics
 
     Private Sub mnuDeleteRegularPay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDeleteRegularPay.Click
         ' No is the default button, so pressing Enter does not delete.
-        If System.Windows.Forms.MessageBox.Show("Удалить платеж?", "Удаление платежа...", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = DialogResult.No Then
+        If System.Windows.Forms.MessageBox.Show("Удалить платеж?", "Удаление платежа...", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> DialogResult.Yes Then
             Exit Sub
         Else
             mfMain.ODDA.UpdateCommand = mfMain.ODUC

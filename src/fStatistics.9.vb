@@ -215,7 +215,7 @@ Partial Public Class fStatistics
                 'Добавляем дату, если ее нет
                 If autoRP = False Then
                     txtString = "Добавить запись:" + vbNewLine + CurrentNamePay + " от " & CurrentDatePay & "?"
-                    If MsgBox(txtString, vbYesNo, "Регулярный платеж") = MsgBoxResult.No Then
+                    If MsgBox(txtString, vbYesNo, "Регулярный платеж") <> MsgBoxResult.Yes Then
                         ' Declining skips this day's insert, but the loop still moves on to the
                         ' next day.
                         GoTo NDatePay
@@ -268,7 +268,7 @@ NDatePay:
         'Save old or new value in table? (Old value for manual, new value for automatic)
         If autoRP = False Then
             txtString = "Обновить последнюю дату заполнения?"
-            If MsgBox(txtString, vbYesNo, "Регулярный платеж") = MsgBoxResult.No Then
+            If MsgBox(txtString, vbYesNo, "Регулярный платеж") <> MsgBoxResult.Yes Then
                 Exit Sub
             End If
         End If
@@ -406,7 +406,7 @@ NDatePay:
                 'Добавляем дату, если ее нет
                 If autoRP = False Then
                     txtString = "Добавить запись:" + vbNewLine + CurrentNamePay + " от " & CurrentDatePay & "?"
-                    If MsgBox(txtString, vbYesNo, "Регулярный платеж") = MsgBoxResult.No Then
+                    If MsgBox(txtString, vbYesNo, "Регулярный платеж") <> MsgBoxResult.Yes Then
                         GoTo NDatePay
                     End If
                 End If
@@ -455,7 +455,7 @@ NDatePay:
         'Save old or new value in table? (Old value for manual, new value for automatic)
         If autoRP = False Then
             txtString = "Обновить последнюю дату заполнения?"
-            If MsgBox(txtString, vbYesNo, "Регулярный платеж") = MsgBoxResult.No Then
+            If MsgBox(txtString, vbYesNo, "Регулярный платеж") <> MsgBoxResult.Yes Then
                 Exit Sub
             End If
         End If

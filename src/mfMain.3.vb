@@ -252,7 +252,7 @@ Minimize:
 
             NoMess = False
 
-            If MsgBox(txt, MsgBoxStyle.YesNo, "Внимание!") = MsgBoxResult.No Then Exit Sub
+            If MsgBox(txt, MsgBoxStyle.YesNo, "Внимание!") <> MsgBoxResult.Yes Then Exit Sub
             ' The connection is closed so cs.bd can be overwritten by the copy below.
             ODC.Close()
         End If
@@ -415,7 +415,7 @@ Reconnect:
         End Try
 
         ' The default button is No.
-        If MessageBox.Show("Удалить раздел " + txt + "?", "Удаление раздела...", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.No Then
+        If MessageBox.Show("Удалить раздел " + txt + "?", "Удаление раздела...", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) <> Windows.Forms.DialogResult.Yes Then
             Exit Sub
 
 

@@ -91,6 +91,10 @@ Public Class MainWindowTests
         OnUi(Sub()
             Dim Main = Start()
             NewSection("Ауди")
+            ' Esc (Cancel under Mono) keeps the section.
+            WhenModal(Reply(DialogResult.Cancel))
+            Main.tsbDeleteCar.PerformClick()
+            Assert.Equal(1, Rows("SELECT * FROM CarList").Count)
             WhenModal(Reply(DialogResult.Yes))
             Main.tsbDeleteCar.PerformClick()
             Assert.Equal(0, Rows("SELECT * FROM CarList").Count)

@@ -73,7 +73,8 @@ Public Class SectionWindowTests
                  Assert.Equal(350.0, Records()(0)("SumPay"))
                  Assert.Equal(2, Records().Count)
                  Section.lvHistory.Items(1).Focused = True
-                 WhenModal(Reply(DialogResult.No))
+                 ' Cancel is what Mono's box answers for Esc: it backs out as No does.
+                 WhenModal(Reply(DialogResult.Cancel))
                  Section.tsbDeleteRec.PerformClick()
                  Assert.Equal(2, Records().Count)
                  Section.lvHistory.Items(1).Focused = True
