@@ -62,7 +62,8 @@ Public Class TestForm
         aPicture = GetPhoto(OFD.FileName)
 
         ' OLE DB binds parameters by position, so they must be added in the order of the VALUES
-        ' list.
+        ' list, after those of an earlier click are cleared.
+        mfMain.ODDA.UpdateCommand.Parameters.Clear()
         mfMain.ODDA.UpdateCommand.Parameters.Add("@NP", OleDbType.Integer)
         mfMain.ODDA.UpdateCommand.Parameters("@NP").Value = 0
         mfMain.ODDA.UpdateCommand.Parameters.Add("@Pic", OleDbType.Binary)

@@ -90,7 +90,7 @@ Public Class fAddEditRP
         SQL &= dtpStart.Value.Date.ToOADate & ", "  'StartRPay
         SQL &= dtpEnd.Value.Date.ToOADate & ", "    'EndRPay
         SQL &= "?, "  'PeriodRPay
-        SQL &= tbSum.Text & ", "  'SummRPay
+        SQL &= "?, "  'SummRPay
         SQL &= "?, "   'CommRPay
         If chbAutoPay.Checked Then 'AutoRPay
             SQL &= "True, "
@@ -142,10 +142,12 @@ Public Class fAddEditRP
         mfMain.ODDA.UpdateCommand.CommandText = SQL
         mfMain.ODDA.UpdateCommand.Connection = mfMain.ODC
         mfMain.ODDA.UpdateCommand.Parameters.Clear()
-        ' OleDb binds "?" placeholders by position, not by name. Keep these three additions in the
-        ' same order as RPayName, PeriodRPay and CommRPay appear in the SQL.
+        ' OleDb binds "?" placeholders by position, not by name. Keep these four additions in the
+        ' same order as RPayName, PeriodRPay, SummRPay and CommRPay appear in the SQL. The sum is
+        ' the whole number that cmdOK_Click checked, so a decimal comma cannot break the SQL.
         mfMain.ODDA.UpdateCommand.Parameters.AddWithValue("RPayName", ciRecType.Text)
         mfMain.ODDA.UpdateCommand.Parameters.AddWithValue("PeriodRPay", ciPeriodRP.Text)
+        mfMain.ODDA.UpdateCommand.Parameters.AddWithValue("SummRPay", CInt(tbSum.Text))
         mfMain.ODDA.UpdateCommand.Parameters.AddWithValue("CommRPay", tbComments.Text)
         Try
             mfMain.ODDA.UpdateCommand.ExecuteNonQuery()
@@ -168,7 +170,7 @@ Public Class fAddEditRP
         SQL &= "StartRPay = " & dtpStart.Value.Date.ToOADate & ", "  'StartRPay
         SQL &= "EndRPay = " & dtpEnd.Value.Date.ToOADate & ", "    'EndRPay
         SQL &= "PeriodRPay = ?, "  'PeriodRPay
-        SQL &= "SummRPay = " & tbSum.Text & ", "  'SummRPay
+        SQL &= "SummRPay = ?, "  'SummRPay
         SQL &= "CommRPay = ?, "   'CommRPay
         If chbAutoPay.Checked Then 'AutoRPay
             SQL &= "AutoRPay = True, "
@@ -218,9 +220,10 @@ Public Class fAddEditRP
         mfMain.ODDA.UpdateCommand.Connection = mfMain.ODC
         mfMain.ODDA.UpdateCommand.Parameters.Clear()
         ' The parameters are positional, so this order must follow the "?" marks in the UPDATE
-        ' text: RPayName, PeriodRPay, CommRPay.
+        ' text: RPayName, PeriodRPay, SummRPay, CommRPay.
         mfMain.ODDA.UpdateCommand.Parameters.AddWithValue("RPayName", ciRecType.Text)
         mfMain.ODDA.UpdateCommand.Parameters.AddWithValue("PeriodRPay", ciPeriodRP.Text)
+        mfMain.ODDA.UpdateCommand.Parameters.AddWithValue("SummRPay", CInt(tbSum.Text))
         mfMain.ODDA.UpdateCommand.Parameters.AddWithValue("CommRPay", tbComments.Text)
         Try
             mfMain.ODDA.UpdateCommand.ExecuteNonQuery()

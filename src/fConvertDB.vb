@@ -69,7 +69,7 @@ Public Class fConvertDB
                     Try
                         ' Row 23 of the NSettings-ordered result holds the stored CurrVerCS (see
                         ' the insert for row 23). With 23 rows or fewer this indexer throws, and
-                        ' that exception is the only path into the upgrade.
+                        ' the upgrade runs at once.
                         _tmpStr19 = mfMain.dsTMP.Tables("Settings").Rows(23)("ValueSettings").ToString
                     Catch ex As Exception
                         ' Exit Sub keeps the version comparison below from running on a table that
@@ -81,9 +81,10 @@ Public Class fConvertDB
                     ' CDbl converts the stored text with the current culture. Text it cannot
                     ' convert raises here, outside any Try.
                     If CDbl(_tmpStr19) < mfMain.CurrVerCS Then
-                        ' A stored version lower than CurrVerCS closes the dialog without calling
-                        ' UpdateDataBase19. An equal or higher version leaves the dialog open with
-                        ' its text unchanged.
+                        ' A stored version lower than CurrVerCS is upgraded. An equal or higher
+                        ' version needs nothing, so the dialog closes.
+                        UpdateDataBase19()
+                    Else
                         Me.DialogResult = DialogResult.OK : Me.Dispose()
                     End If
                 End If
@@ -1046,7 +1047,7 @@ Public Class fConvertDB
 
             Try
                 ' Row 23 is the one butGo_Click reads. Once it exists, later starts take the
-                ' version comparison instead of entering this method.
+                ' version comparison, and only an older version enters this method.
                 _tmpStr19 = mfMain.dsTMP.Tables("Settings").Rows(23)("ValueSettings").ToString
                 TmpStr = "Корректная запись в настройках (Line 23)"
                 Dim lvi004 As New ListViewItem(TmpStr)
@@ -1158,6 +1159,18 @@ Public Class fConvertDB
             ' On success, butGo's new caption matches the second Case in butGo_Click, and
             ' butCancel still calls End through the same handler.
             If mfMain.ConvertDB = True Then
+                ' Row 23 of an older database takes the current version, so the next start does
+                ' not offer the upgrade again.
+                mfMain.ODDA.UpdateCommand.CommandText = "UPDATE Settings SET ValueSettings = ? WHERE NSettings = 23"
+                mfMain.ODDA.UpdateCommand.Connection = mfMain.ODC
+                mfMain.ODDA.UpdateCommand.Parameters.Clear()
+                mfMain.ODDA.UpdateCommand.Parameters.AddWithValue("ValueSettings", mfMain.CurrVerCS.ToString)
+                Try
+                    mfMain.ODDA.UpdateCommand.ExecuteNonQuery()
+                Catch ex As Exception
+                    mfMain.SaveToReport("Ошибка!", "05x01x26: " & ex.Message)
+                End Try
+                mfMain.ODDA.UpdateCommand.Parameters.Clear()
                 butCancel.Visible = True
                 butCancel.Enabled = True
                 butCancel.Text = "Закрыть программу"

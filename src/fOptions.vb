@@ -11,9 +11,10 @@ Public Class fOptions
         Else
             sSQL = sSQL + " LoadCar = False,"
         End If
-        ' The build date is written as an OLE Automation serial number (days since 30 Dec 1899,
-        ' with the time as a fraction). For example, 1 Jan 1980 at midnight is 29222.
-        sSQL = sSQL + " DateOfBorn = " + CStr(dtpBorn.Value.ToOADate()) + ","
+        ' The build date is written as an OLE Automation serial number (days since 30 Dec 1899),
+        ' with the time dropped so that no decimal separator reaches the SQL. For example,
+        ' 1 Jan 1980 is 29222.
+        sSQL = sSQL + " DateOfBorn = " + CStr(dtpBorn.Value.Date.ToOADate()) + ","
         sSQL = sSQL + " VIN = ?,"
         sSQL = sSQL + " TODelta = ?,"
         ' The currency code is stored one-based: list index 0 (RUB) becomes 1, and index 3 (EUR)

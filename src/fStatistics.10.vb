@@ -2,8 +2,9 @@ Partial Public Class fStatistics
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Monthly fill for list item id. Starting from its last filled date, every month up to the end
-    ''' date or today that has no record is given one. With autoRP set, nothing is asked.
+    ''' Monthly fill for list item id. Starting from its last filled date, or from its start date when
+    ''' that is later, every month up to the end date or today that has no record is given one. With
+    ''' autoRP set, nothing is asked.
     ''' </summary>
     Private Sub TakeRP2(ByVal id As Integer, ByVal autoRP As Boolean) 'По месяцам
         Dim lvRegularPayMember As String = lvRegularPay.Items(id).Text
@@ -23,7 +24,7 @@ Partial Public Class fStatistics
         If FirstDate.ToOADate < LastRP.ToOADate Then
             FirstDate = LastRP
         End If
-        Dim stNowDate As DateTime = LastRP
+        Dim stNowDate As DateTime = FirstDate
         Dim LastNowDate As DateTime = stNowDate
 
         Do Until stNowDate > NextDate
@@ -166,7 +167,7 @@ p2:
         If FirstDate.ToOADate < LastRP.ToOADate Then
             FirstDate = LastRP
         End If
-        Dim stNowDate As DateTime = LastRP
+        Dim stNowDate As DateTime = FirstDate
         Dim LastNowDate As DateTime = stNowDate
         Do Until stNowDate > NextDate
             MinYear = CDate("01.01." & stNowDate.Year)
@@ -248,8 +249,8 @@ p3:
         End Try
     End Sub
     ''' <summary>
-    ''' Quarterly fill, following the same rules as TakeRP2, stepping three months from the last
-    ''' filled date.
+    ''' Quarterly fill, following the same rules as TakeRP2, stepping three months from the same
+    ''' starting date.
     ''' </summary>
     Private Sub TakeRP4(ByVal id As Integer, ByVal autoRP As Boolean) 'По кварталам
         Dim lvRegularPayMember As String = lvRegularPay.Items(id).Text
@@ -265,7 +266,7 @@ p3:
         If FirstDate.ToOADate < LastRP.ToOADate Then
             FirstDate = LastRP
         End If
-        Dim stNowDate As DateTime = LastRP
+        Dim stNowDate As DateTime = FirstDate
         Dim LastNowDate As DateTime = stNowDate
         Do Until stNowDate > NextDate
             Select Case stNowDate.Month

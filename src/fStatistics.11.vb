@@ -25,9 +25,9 @@ Partial Public Class fStatistics
         If DateLastPay.ToOADate = Date2.ToOADate Then Exit Sub
 
         If Date1.ToOADate < DateLastPay.ToOADate Then Date1 = DateLastPay
-        ' The walk starts at the last filled date, so that date's own half-year is checked again;
-        ' a payment already in it prevents a duplicate.
-        Date3 = DateLastPay
+        ' The walk starts at the later of the start date and the last filled date, so that date's
+        ' own half-year is checked again; a payment already in it prevents a duplicate.
+        Date3 = Date1
 10:     Do While Date3 <= Date2
             ' Each step checks the calendar half-year that contains Date3. For example, 10.08.2024
             ' falls in the period 01.07.2024 to 31.12.2024.
@@ -100,7 +100,7 @@ Partial Public Class fStatistics
             'Have checked or added element
             '-------------------------------
 2:          Date3 = Date3.AddMonths(6)
-            ' Steps are six months from the last date. For example, 15.03.2023 gives 15.09.2023,
+            ' Steps are six months from the starting date. For example, 15.03.2023 gives 15.09.2023,
             ' then 15.03.2024. Filling stops past Date2 or past today, so no future entries are
             ' made.
             If Date3.ToOADate > Date2.ToOADate Then Exit Do

@@ -82,11 +82,12 @@ Partial Public Class fStatistics
             MassDayCur = 0
             MassMonthCur = 0
             MassYearCur = 0
-            ' Walks forward one day at a time. A month completes only on a date whose day number
-            ' equals the birth day, and every 12 months make a year. Example: born 15 Jan, today
-            ' 20 Mar gives 2 months (15 Feb, 15 Mar) and 5 days.
+            ' Walks forward one day at a time. A month completes on the date one more whole month
+            ' after the birth date (the month's last day where it has no such day), and every 12
+            ' months make a year. Example: born 15 Jan, today 20 Mar gives 2 months (15 Feb,
+            ' 15 Mar) and 5 days; born 31 Jan, the months complete on 28 Feb and 31 Mar.
             For Count = 1 To AllDays
-                If BornDate.AddDays(Count).Day <> MassDay Then
+                If BornDate.AddDays(Count) <> BornDate.AddMonths(MassYearCur * 12 + MassMonthCur + 1) Then
                     MassDayCur = MassDayCur + 1
                 Else
                     MassDayCur = 0

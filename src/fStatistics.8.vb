@@ -195,13 +195,14 @@ Partial Public Class fStatistics
         End Try
 
         '/// Проверяем количество топлива на валидность, если выбран тип записи "Топливо'
-        If tbOil.Text <= 0 And ciRecType.SelectedItem.Text = "Топливо" Then
+        ' An empty or non-numeric amount is refused as well, and is not read for other kinds.
+        If ciRecType.SelectedItem.Text = "Топливо" AndAlso (Not IsNumeric(tbOil.Text) OrElse tbOil.Text <= 0) Then
             MsgBox("Количество топлива введено неверно!", MsgBoxStyle.Exclamation, "Внимание!")
             tbOil.Focus()
             Exit Sub
         End If
         '/// Проверяем пробег на валидность, если задана замена топлива
-        If chbRun.Checked = True And tbRun.Text <= 0 Then
+        If chbRun.Checked = True AndAlso (Not IsNumeric(tbRun.Text) OrElse tbRun.Text <= 0) Then
             MsgBox("Пробег введен неверно!", MsgBoxStyle.Exclamation, "Внимание!")
             tbRun.Focus()
             Exit Sub

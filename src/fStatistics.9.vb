@@ -188,7 +188,7 @@ Partial Public Class fStatistics
             StartRPay = LastDateRPay
         End If
 
-        CurrentDatePay = LastDateRPay
+        CurrentDatePay = StartRPay
 
         ' The loop ends once the date passes EndRPay, or once the next date would pass today.
         While True

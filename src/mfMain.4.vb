@@ -55,8 +55,8 @@ Partial Public Class mfMain
 
         '>>Запускаем SQL-запрос
         Try
-            ' A failing step logs its own code and returns. The table and any columns added before
-            ' that step stay in the database.
+            ' A failing step logs its own code and returns. A step that fails after this one, up to
+            ' the CarList row, drops the table again first, so the next attempt can take this ID.
             ODDA.UpdateCommand.ExecuteNonQuery()
         Catch ex3 As Exception
             SaveToReport("Ошибка!", "00x08x00: " + ex3.Message)
@@ -77,7 +77,7 @@ Partial Public Class mfMain
             ODDA.UpdateCommand.ExecuteNonQuery()
         Catch ex3 As Exception
             SaveToReport("Ошибка!", "00x08x01: " + ex3.Message)
-            Exit Sub
+            GoTo DropTable
         End Try
 
         fProgress.pbProgress.Value = 20
@@ -94,7 +94,7 @@ Partial Public Class mfMain
             ODDA.UpdateCommand.ExecuteNonQuery()
         Catch ex3 As Exception
             SaveToReport("Ошибка!", "00x08x02: " + ex3.Message)
-            Exit Sub
+            GoTo DropTable
         End Try
 
         fProgress.pbProgress.Value = 25
@@ -111,7 +111,7 @@ Partial Public Class mfMain
             ODDA.UpdateCommand.ExecuteNonQuery()
         Catch ex3 As Exception
             SaveToReport("Ошибка!", "00x08x03: " + ex3.Message)
-            Exit Sub
+            GoTo DropTable
         End Try
 
         fProgress.pbProgress.Value = 30
@@ -128,7 +128,7 @@ Partial Public Class mfMain
             ODDA.UpdateCommand.ExecuteNonQuery()
         Catch ex3 As Exception
             SaveToReport("Ошибка!", "00x08x04: " + ex3.Message)
-            Exit Sub
+            GoTo DropTable
         End Try
 
         fProgress.pbProgress.Value = 35
@@ -145,7 +145,7 @@ Partial Public Class mfMain
             ODDA.UpdateCommand.ExecuteNonQuery()
         Catch ex3 As Exception
             SaveToReport("Ошибка!", "00x08x05: " + ex3.Message)
-            Exit Sub
+            GoTo DropTable
         End Try
 
         fProgress.pbProgress.Value = 40
@@ -162,7 +162,7 @@ Partial Public Class mfMain
             ODDA.UpdateCommand.ExecuteNonQuery()
         Catch ex3 As Exception
             SaveToReport("Ошибка!", "00x08x06: " + ex3.Message)
-            Exit Sub
+            GoTo DropTable
         End Try
 
         fProgress.pbProgress.Value = 45
@@ -179,7 +179,7 @@ Partial Public Class mfMain
             ODDA.UpdateCommand.ExecuteNonQuery()
         Catch ex3 As Exception
             SaveToReport("Ошибка!", "00x08x07: " + ex3.Message)
-            Exit Sub
+            GoTo DropTable
         End Try
 
         fProgress.pbProgress.Value = 50
@@ -196,7 +196,7 @@ Partial Public Class mfMain
             ODDA.UpdateCommand.ExecuteNonQuery()
         Catch ex3 As Exception
             SaveToReport("Ошибка!", "00x08x08: " + ex3.Message)
-            Exit Sub
+            GoTo DropTable
         End Try
 
         fProgress.pbProgress.Value = 55
@@ -213,7 +213,7 @@ Partial Public Class mfMain
             ODDA.UpdateCommand.ExecuteNonQuery()
         Catch ex3 As Exception
             SaveToReport("Ошибка!", "00x08x09: " + ex3.Message)
-            Exit Sub
+            GoTo DropTable
         End Try
 
         fProgress.pbProgress.Value = 60
@@ -230,7 +230,7 @@ Partial Public Class mfMain
             ODDA.UpdateCommand.ExecuteNonQuery()
         Catch ex3 As Exception
             SaveToReport("Ошибка!", "00x08x10: " + ex3.Message)
-            Exit Sub
+            GoTo DropTable
         End Try
 
         fProgress.pbProgress.Value = 65
@@ -262,7 +262,7 @@ Partial Public Class mfMain
             ODDA.UpdateCommand.ExecuteNonQuery()
         Catch ex3 As Exception
             SaveToReport("Ошибка!", "00x08x11: " + ex3.Message)
-            Exit Sub
+            GoTo DropTable
         Finally
             ' Clears the shared command's parameters even on failure, so they do not leak into the
             ' next statement run on ODUC.
@@ -428,6 +428,15 @@ Partial Public Class mfMain
 
         '>>Возвращаем курсор в виде стрелки
         Me.Cursor = Cursors.Default
+        Exit Sub
+
+DropTable:
+        ODDA.UpdateCommand.CommandText = "DROP TABLE " + CStr(intIDInTable)
+        Try
+            ODDA.UpdateCommand.ExecuteNonQuery()
+        Catch ex3 As Exception
+            SaveToReport("Ошибка!", "00x08x17: " + ex3.Message)
+        End Try
     End Sub
 #End Region
 End Class

@@ -17,12 +17,15 @@ Partial Public Class mfMain
         ' Each Select below has Case False and Case cHigh, which covers both Boolean values, so
         ' exactly one chart is touched per branch.
         Const cHigh = True
-        ' This branch always acts on MiniChart1, tbOilPrice and lblMiniOilQ, whatever HighOrLow
-        ' is.
-        If MiniOilDataErr = True Then
+        ' Without data only the chart, slider and label on the HighOrLow side are emptied.
+        If MiniOilDataErr = True And HighOrLow Then
             MiniChart1.Series.Clear()
             tbOilPrice.Enabled = False
             lblMiniOilQ.Text = "Недостаточно данных!"
+        ElseIf MiniOilDataErr = True Then
+            MiniChart2.Series.Clear()
+            tbKMPrice.Enabled = False
+            lblMiniKMQ.Text = "Недостаточно данных!"
         Else
             ' Index 0 holds the highest Y seen and index 1 its X. The highest starts at 0, so only
             ' values above zero replace it, while the lowest is seeded from the first row.

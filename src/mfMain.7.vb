@@ -10,9 +10,14 @@ Partial Public Class mfMain
     ''' </summary>
     Private Sub DrawKMPrice(ByVal HighOrLow As Boolean)
         Dim HoL As Boolean = True
-        ' A set MiniKMDataErr stops drawing for either HighOrLow value; only MiniChart2 and
-        ' tbKMPrice are reset here.
-        If MiniKMDataErr = True Then
+        ' A set MiniKMDataErr stops drawing for either HighOrLow value; only the chart, slider and
+        ' label on that side are reset here.
+        If MiniKMDataErr = True And HighOrLow Then
+            MiniChart1.Series.Clear()
+            tbOilPrice.Enabled = False
+            lblMiniOilQ.Text = "Недостаточно данных!"
+            Exit Sub
+        ElseIf MiniKMDataErr = True Then
             MiniChart2.Series.Clear()
             tbKMPrice.Enabled = False
             lblMiniKMQ.Text = "Недостаточно данных!"
