@@ -105,6 +105,15 @@ Public Class ChartTests
         OnUi(Sub()
                  Dim Section = NewSectionWindow()
                  AddRecord(Section, "Топливо", "1800", "10500", "40")
+                 AddRecord(Section, "Мойка", "300", "10700")
+                 ' The cost per km has two points, the fuel price one: only its side is emptied.
+                 If Not Main.tsbMiniShow.Checked Then Main.tsbMiniShow.PerformClick()
+                 Main.MiniOilData = "Cтоимость 1 км. пробега"
+                 Main.MiniKMData = "Стоимость литра топлива"
+                 Main.MiniChoice()
+                 Assert.Equal(2, Main.MiniChart1.Series("a").Points.Count)
+                 Assert.Empty(Main.MiniChart2.Series)
+                 Assert.Equal("Недостаточно данных!", Main.lblMiniKMQ.Text)
                  Main.tsbCharts.PerformClick()
                  Main.OilPriceTool.PerformClick()
                  Assert.True(Cars_Statistics.My.MyProject.Forms.fCharts.lblNoCharts.Visible)

@@ -36,21 +36,30 @@ Public Class DataBaseTests
                  Main.ODUC.ExecuteNonQuery()
                  Main.ODUC.CommandText = "DROP TABLE LRP1"
                  Main.ODUC.ExecuteNonQuery()
-                 WhenModal(Sub(Dialog)
-                               Dim Convert = DirectCast(Dialog, fConvertDB)
-                               Convert.butGo.PerformClick()
-                               Assert.Equal("Запустить программу", Convert.butGo.Text)
-                               Convert.butGo.PerformClick()
-                           End Sub)
-                 ' As mfMain_Load runs it: the dialog sits under the splash.
-                 Cars_Statistics.My.MyProject.Forms.fSplash.Show()
-                 Main.NewStartLoad()
-                 Cars_Statistics.My.MyProject.Forms.fSplash.Dispose()
-                 Assert.True(Main.Enabled)
-                 Assert.True(File.Exists("cs.bd.back"))
-                 Assert.Equal(24, Rows("SELECT * FROM Settings").Count)
-                 Assert.Equal("1,9", Rows("SELECT * FROM Settings WHERE NSettings = 23")(0)("ValueSettings"))
-                 Assert.Equal(0, Rows("SELECT * FROM LRP1").Count)
+                 Dim Upgrade = Sub()
+                                   WhenModal(Sub(Dialog)
+                                                 Dim Convert = DirectCast(Dialog, fConvertDB)
+                                                 Convert.butGo.PerformClick()
+                                                 Assert.Equal("Запустить программу", Convert.butGo.Text)
+                                                 Convert.butGo.PerformClick()
+                                             End Sub)
+                                   ' As mfMain_Load runs it: the dialog sits under the splash.
+                                   Cars_Statistics.My.MyProject.Forms.fSplash.Show()
+                                   Main.NewStartLoad()
+                                   Cars_Statistics.My.MyProject.Forms.fSplash.Dispose()
+                                   Assert.True(Main.Enabled)
+                                   Assert.True(File.Exists("cs.bd.back"))
+                                   Assert.Equal(24, Rows("SELECT * FROM Settings").Count)
+                                   Assert.Equal("1,9", Rows("SELECT * FROM Settings WHERE NSettings = 23")(0)("ValueSettings"))
+                                   Assert.Equal(0, Rows("SELECT * FROM LRP1").Count)
+                               End Sub
+                 Upgrade()
+                 ' A database that has the version row, of an older version.
+                 Main.ODUC.CommandText = "UPDATE Settings SET ValueSettings = '1,8' WHERE NSettings = 23"
+                 Main.ODUC.ExecuteNonQuery()
+                 Main.ODUC.CommandText = "DROP TABLE LRP1"
+                 Main.ODUC.ExecuteNonQuery()
+                 Upgrade()
              End Sub)
     End Sub
 

@@ -11,11 +11,13 @@ Public Class DialogTests
                                Options.ciCurrency.SelectedIndex = 3
                                Options.cbGrid.Checked = False
                                Options.tbTORun.Text = "10000"
+                               Options.dtpBorn.Value = New Date(2020, 5, 17, 15, 30, 0)
                                Options.OK_Button.PerformClick()
                            End Sub)
                  Main.tsbOptions.PerformClick()
                  Dim Row = Rows("SELECT * FROM CarList")(0)
                  Assert.Equal({4, 10000}, {Row("CarCurrency"), Row("TODelta")})
+                 Assert.Equal(New Date(2020, 5, 17), Row("DateOfBorn"))
                  Assert.False(Row("ShowGrid"))
                  Assert.Equal("EUR", Section.CurrencyDec)
                  Assert.False(Section.lvHistory.GridLines)
@@ -84,11 +86,11 @@ Public Class DialogTests
     Public Sub RegularPaymentsAreAddedAndPostedWhenDue()
         OnUi(Sub()
                  Dim Section = NewSectionWindow()
-                 AddRecord(Section, "Мойка", "300", Day:=Date.Today.AddMonths(-4))
+                 AddRecord(Section, "Мойка", "300", Day:=Date.Today.AddMonths(-8))
                  WhenModal(Sub(Dialog)
                                Dim Payment = DirectCast(Dialog, fAddEditRP)
                                Payment.ciRecType.Text = "Парковка"
-                               Payment.tbSum.Text = "100"
+                               Payment.tbSum.Text = "100,5"
                                Payment.dtpStart.Value = Date.Today.AddMonths(-3)
                                Payment.dtpEnd.Value = Date.Today.AddMonths(3)
                                Payment.chbAutoPay.Checked = True
@@ -106,6 +108,35 @@ Public Class DialogTests
                  Section.lvRegularPay.Items(0).Focused = True
                  Section.mnuDeleteRegularPay.PerformClick()
                  Assert.Equal(0, Rows("SELECT * FROM LRP1").Count)
+                 ' Entered by hand from seven months back, then edited to run by itself from two days
+                 ' ago: its last date stays at the old start, and nothing before the new one is posted.
+                 Dim Periods() As String = {"Ежедневно", "Ежемесячно", "Ежеквартально", "Ежегодно", "Раз в полгода"}
+                 Dim Kinds() As String = {"Омывайка", "Шиномонтаж", "КАСКО", "ОСАГО", "ГринКард"}
+                 For i As Integer = 0 To 4
+                     Dim Kind As String = Kinds(i), Period As String = Periods(i)
+                     WhenModal(Sub(Dialog)
+                                   Dim Payment = DirectCast(Dialog, fAddEditRP)
+                                   Payment.ciRecType.Text = Kind
+                                   Payment.ciPeriodRP.Text = Period
+                                   Payment.tbSum.Text = "50"
+                                   Payment.dtpStart.Value = Date.Today.AddMonths(-7)
+                                   Payment.chbActive.Checked = True
+                                   Payment.cmdOK.PerformClick()
+                               End Sub)
+                     Section.mnuAddRegularPay.PerformClick()
+                     Section.lvRegularPay.Items.Cast(Of ListViewItem).First(Function(Item) Item.Text = Kind).Focused = True
+                     WhenModal(Sub(Dialog)
+                                   Dim Payment = DirectCast(Dialog, fAddEditRP)
+                                   Payment.dtpStart.Value = Date.Today.AddDays(-2)
+                                   Payment.tbSum.Text = "60,5"
+                                   Payment.chbAutoPay.Checked = True
+                                   Payment.cmdOK.PerformClick()
+                               End Sub)
+                     Section.mnuEditRegularPay.PerformClick()
+                     Dim Paid = Records().Cast(Of DataRow).Where(Function(R) CStr(R("NamePay")) = Kind).ToList
+                     Assert.NotEmpty(Paid)
+                     Assert.All(Paid, Sub(R) Assert.True(CDate(R("DatePay")) >= Date.Today.AddDays(-2) And R("SumPay") = 60.0, Period & ": " & CStr(R("DatePay"))))
+                 Next
              End Sub)
     End Sub
 
@@ -129,6 +160,18 @@ Public Class DialogTests
                  Section.mnuCollapseAll.PerformClick()
                  Assert.False(Tree.Nodes(0).IsExpanded)
                  File.Delete(Ini)
+                 ' Made on the 31st: the months without that day count as well.
+                 Dim Born As New Date(Date.Today.Year - 1, 7, 31)
+                 Main.ODUC.CommandText = "UPDATE CarList SET DateOfBorn = " & Born.ToOADate
+                 Main.ODUC.ExecuteNonQuery()
+                 Section.ShowData()
+                 Dim Months As Integer = 0
+                 While Born.AddMonths(Months + 1) <= Date.Today
+                     Months += 1
+                 End While
+                 Dim Age As String = Tree.Nodes("General").Nodes("Exist").Text
+                 Assert.Equal(Months Mod 12, CInt(Val(Text.RegularExpressions.Regex.Match(Age, "(\d+) месяц").Groups(1).Value)))
+                 Assert.Equal((Date.Today - Born.AddMonths(Months)).Days, CInt(Val(Text.RegularExpressions.Regex.Match(Age, "(\d+) д").Groups(1).Value)))
              End Sub)
     End Sub
 

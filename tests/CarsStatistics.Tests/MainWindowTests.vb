@@ -38,6 +38,16 @@ Public Class MainWindowTests
             Next
             Assert.NotNull(Window("Ауди"))
             Assert.Equal("Ауди", Main.tssbCars.Text)
+            ' A write that fails half way (as on a full disk) leaves no table to block the next try.
+            Main.ODUC.CommandText = "CREATE TRIGGER Full BEFORE INSERT ON CarList BEGIN SELECT RAISE(ABORT, 'disk full'); END"
+            Main.ODUC.ExecuteNonQuery()
+            NewSection("Лада")
+            Assert.Null(Window("Лада"))
+            Main.ODUC.CommandText = "DROP TRIGGER Full"
+            Main.ODUC.ExecuteNonQuery()
+            NewSection("Лада")
+            Assert.NotNull(Window("Лада"))
+            Assert.Equal(2, Rows("SELECT * FROM CarList WHERE NameCar = 'Лада'")(0)("NCar"))
              End Sub)
     End Sub
 

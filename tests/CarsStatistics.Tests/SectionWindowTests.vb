@@ -24,12 +24,19 @@ Public Class SectionWindowTests
                  Dim Section = NewSectionWindow()
                  AddRecord(Section, "Мойка", "300", "10000", Day:=Date.Today.AddDays(-1))
                  Shown.Clear()
-                 WhenModal(Reply(DialogResult.OK), Reply(DialogResult.OK), Reply(DialogResult.OK), Reply(DialogResult.OK))
+                 WhenModal(Reply(DialogResult.OK), Reply(DialogResult.OK), Reply(DialogResult.OK), Reply(DialogResult.OK), Reply(DialogResult.OK), Reply(DialogResult.OK))
                  AddRecord(Section, "Мойка", "")
                  AddRecord(Section, "Топливо", "500", Litres:="0")
+                 AddRecord(Section, "Топливо", "500", Litres:="")
                  AddRecord(Section, "Ремонт", "500", "9000")
                  AddRecord(Section, "Другое", "500", Name:="")
-                 Assert.Equal(4, Shown.Count)
+                 ' The run box checked and left empty.
+                 Section.tsbNewRec.PerformClick()
+                 Section.ciRecType.Text = "Мойка"
+                 Section.tbSum.Text = "500"
+                 Section.chbRun.Checked = True
+                 Section.bOK.PerformClick()
+                 Assert.Equal(6, Shown.Count)
                  Assert.All(Shown, Sub(Text) Assert.StartsWith("Внимание!", Text))
                  Assert.Equal(1, Records().Count)
                  Assert.Equal(268, Section.scStstistics.SplitterDistance)
