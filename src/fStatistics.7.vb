@@ -17,7 +17,7 @@ Partial Public Class fStatistics
 
         Dim AllDays As Integer
 
-        Dim MassYear As Integer, MassMonth As Integer, MassDay As Integer, MassDayCur As Integer, MassMonthCur As Integer, MassYearCur As Integer
+        Dim MassYear As Integer, MassMonth As Integer, MassDayCur As Integer, MassMonthCur As Integer, MassYearCur As Integer
 
         Dim ExistTxt As String
 
@@ -78,7 +78,6 @@ Partial Public Class fStatistics
             AllDays = Date.Today.Subtract(BornDate).TotalDays.ToString
             MassYear = BornDate.Year
             MassMonth = BornDate.Month
-            MassDay = BornDate.Day
             MassDayCur = 0
             MassMonthCur = 0
             MassYearCur = 0
