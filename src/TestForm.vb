@@ -52,7 +52,8 @@ Public Class TestForm
         OFD.InitialDirectory = Application.StartupPath
         OFD.Filter = "PNG|*.png|JPG|*.jpg"
         If OFD.ShowDialog = DialogResult.Cancel Then Exit Sub
-        ' FromFile keeps the file locked until the image is disposed.
+        ' FromFile keeps the file locked until the image is disposed, so the previous one goes first.
+        If pbPic.Image IsNot Nothing Then pbPic.Image.Dispose()
         pbPic.Image = Drawing.Image.FromFile(OFD.FileName)
     End Sub
 

@@ -109,8 +109,8 @@ Public Class fConvertDB
         Dim _tmpStr19 As String
 
         ' Both buttons stay disabled while the connection is closed and the settings are being
-        ' written, so End cannot run mid-step. They are enabled again only in the final block
-        ' after label 1.
+        ' written, so End cannot run mid-step. They are enabled again in the final block after
+        ' label 1, or the close button alone where a failed step returns early.
         Me.Cursor = Cursors.WaitCursor
         butCancel.Enabled = False
         butGo.Enabled = False
@@ -141,7 +141,8 @@ Public Class fConvertDB
             lvi.ImageIndex = 4
             Me.lvUpdateDB.Refresh()
             ' On a failed copy nothing else runs. The connection stays closed and the status row
-            ' stays at index 4.
+            ' stays at index 4; only the close button comes back.
+            butCancel.Enabled = True : Me.Cursor = Cursors.Default
             Exit Sub
         End Try
 
@@ -184,6 +185,7 @@ Public Class fConvertDB
             ' The same code is used for the CarList fill failure further down.
             mfMain.SaveToReport("Ошибка!", "05x01x24: " & ex.Message)
             mfMain.ConvertDB = False
+            butCancel.Enabled = True : Me.Cursor = Cursors.Default
             Exit Sub
         End Try
 
@@ -1118,14 +1120,15 @@ Public Class fConvertDB
             ' With no cars, j is -1, the loop body never runs, and the step goes straight to
             ' "Завершено".
             Dim j As Integer = mfMain.dsOptions.Tables("CarList").Rows.Count - 1
+            ' A failed settings insert is kept aside, so the loop sees only its own failures.
+            Dim SettingsOK As Boolean = mfMain.ConvertDB
+            mfMain.ConvertDB = True
             'Цикл по добавлению таблиц для машин в базу
             For k = 0 To j
                 ' The table name is "LRP" followed by the car's NCar: NCar 3 gives LRP3.
                 ' AddNewRegularPay reports failure only through mfMain.ConvertDB, which is checked
                 ' right after the call.
                 mfMain.AddNewRegularPay("LRP" & mfMain.dsOptions.Tables("CarList").Rows(k).Item("NCar"))
-                ' ConvertDB is not reset before the loop. A False left by a failed settings insert
-                ' therefore also stops the loop at the first car and shows that car as failed.
                 If mfMain.ConvertDB = False Then
                     mfMain.ConvertDB = False
                     TmpStr = "Создание таблицы " & mfMain.dsOptions.Tables("CarList").Rows(k).Item("NameCar")
@@ -1147,6 +1150,7 @@ Public Class fConvertDB
                     Me.lvUpdateDB.Items.Add(Lvi)
                 End If
             Next k
+            mfMain.ConvertDB = mfMain.ConvertDB And SettingsOK
             TmpStr = "Обновление таблиц базы данных"
             Dim Lvi5 As New ListViewItem(TmpStr)
             _tmpStr19 = "Завершено"

@@ -149,9 +149,10 @@ Public Class fOptions
             cbOptionsCar.Text = mfMain.CurrentCarName
         Else
             Try
-                cbOptionsCar.SelectedIndex = 0
+                ' Disabled first, so the reload that the selection fires skips the placeholder.
                 tcOptions.Enabled = False
                 OK_Button.Enabled = False
+                cbOptionsCar.SelectedIndex = 0
             Catch ex As Exception
                 mfMain.SaveToReport("Ошибка!", "02x01x01: " & ex.Message)
             End Try

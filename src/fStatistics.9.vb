@@ -111,7 +111,7 @@ Partial Public Class fStatistics
         Dim Percent As Integer = 100 / (lvRegularPay.Items.Count)
         For i = 0 To lvRegularPay.Items.Count - 1
             fProgress.lblProgress.Text = "Стадия " + CStr(i + 1) + " из " + CStr(lvRegularPay.Items.Count) + ". Пожалуйста, подождите..."
-            fProgress.pbProgress.Value = Percent
+            fProgress.pbProgress.Value = Math.Min(Percent * (i + 1), 100)
             fProgress.Refresh()
             If lvRegularPay.Items(i).StateImageIndex = 6 Then
                 Continue For

@@ -308,9 +308,9 @@ Minimize:
             With SFD
                 .Filter = "DataBases|*.bd|BackUpDataBase|*.back"
                 .InitialDirectory = Application.StartupPath
-                ' Colons from the date text are replaced because they are not allowed in file
-                ' names.
-                .FileName = "cs_" + Format(Date.Now, "").Replace(":", "-") + "_" + ".bd"
+                ' Colons and slashes from the date text are replaced because they are not allowed
+                ' in file names.
+                .FileName = "cs_" + Format(Date.Now, "").Replace(":", "-").Replace("/", "-") + "_" + ".bd"
                 ' Cancel skips the copy but still reconnects.
                 If .ShowDialog = Windows.Forms.DialogResult.Cancel Then GoTo Reconnect
                 If .FileName = IO.Path.Combine(Application.StartupPath, "cs.bd") Then

@@ -60,7 +60,7 @@ Partial Public Class mfMain
             ODDA.UpdateCommand.ExecuteNonQuery()
         Catch ex3 As Exception
             SaveToReport("Ошибка!", "00x08x00: " + ex3.Message)
-            Exit Sub
+            GoTo Failed
         End Try
 
         fProgress.pbProgress.Value = 15
@@ -275,7 +275,7 @@ Partial Public Class mfMain
             Me.tssbCars.DropDownItems.Add(NC)
         Catch ex3 As Exception
             SaveToReport("Ошибка!", "00x08x12: " + ex3.Message)
-            Exit Sub
+            GoTo Failed
         End Try
 
         fProgress.pbProgress.Value = 100
@@ -312,7 +312,7 @@ Partial Public Class mfMain
                 ODCAC.Open()
             Catch ex As Exception
                 SaveToReport("Ошибка!", "00x08x13: " + ex.Message)
-                Exit Sub
+                GoTo Failed
             End Try
 
             '>>Формируем SQL-запрос
@@ -324,7 +324,8 @@ Partial Public Class mfMain
                 ODDACA.Fill(dsCostAct, "Main")
             Catch ex As Exception
                 SaveToReport("Ошибка!", "00x08x14: " + ex.Message)
-                Exit Sub
+                ODCAC.Close()
+                GoTo Failed
             End Try
 
             '>>В цикле начинаем заполнять значения
@@ -437,6 +438,10 @@ DropTable:
         Catch ex3 As Exception
             SaveToReport("Ошибка!", "00x08x17: " + ex3.Message)
         End Try
+Failed:
+        ' Every failed step ends here, so the progress window and the wait cursor go.
+        fProgress.Dispose()
+        Me.Cursor = Cursors.Default
     End Sub
 #End Region
 End Class
