@@ -60,6 +60,8 @@ Public Class TestForm
     Private Sub bRec_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bRec.Click
         Dim sSQL As String
         Dim aPicture() As Byte
+        ' Nothing is recorded until a picture has been chosen with Browse.
+        If OFD.FileName = "" Then Exit Sub
         aPicture = GetPhoto(OFD.FileName)
 
         ' OLE DB binds parameters by position, so they must be added in the order of the VALUES
@@ -93,7 +95,8 @@ Public Class TestForm
             mfMain.SaveToReport("Ошибка!", "pic1: " & ex.Message)
             Return
         End Try
-        ' With no rows in tPics there is no row 0 and this line throws.
+        ' With no rows in tPics there is no row 0 and nothing to show.
+        If dsLocalPic.Tables("tPics").Rows.Count = 0 Then Return
         aPicture = dsLocalPic.Tables("tPics").Rows(0)("pPic")
         ' The stream must stay open while the image is shown, so it is not disposed.
         Dim ms As New MemoryStream(aPicture)

@@ -210,9 +210,10 @@ Public Class fCharts
 
         For i = 0 To gd
 
-            ' Rows marked "Plus" take the empty first branch and fall through to NextRow, so they
-            ' are never counted.
+            ' Rows marked "Plus" and negative amounts take the empty first branches and fall
+            ' through to NextRow, so they are never counted.
             If mfMain.dsTMP.Tables(mfMain.CurrentCarTable.ToString).Rows(i)("PlusMinus") = "Plus" Then
+            ElseIf CDbl(mfMain.dsTMP.Tables(mfMain.CurrentCarTable.ToString).Rows(i).Item(4)) < 0 Then
             ElseIf mfMain.dsTMP.Tables(mfMain.CurrentCarTable.ToString).Rows(i)("CheckCharts") = False Then
                 Continue For
             Else

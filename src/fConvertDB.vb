@@ -127,7 +127,7 @@ Public Class fConvertDB
         Me.lvUpdateDB.Refresh()
 
         ' This connection is closed so the copy is made from a file that it is not holding open.
-        ' It stays closed until ConnectionOpen below.
+        ' It stays closed until ConnectionOpen below, or in the Catch of a failed copy.
         mfMain.ODC.Close()
         Try
             ' "cs.bd" is resolved against the current working directory. Overwrite True replaces a
@@ -140,8 +140,10 @@ Public Class fConvertDB
             lvi.SubItems(1).Text = "Ошибка!"
             lvi.ImageIndex = 4
             Me.lvUpdateDB.Refresh()
-            ' On a failed copy nothing else runs. The connection stays closed and the status row
-            ' stays at index 4; only the close button comes back.
+            ' On a failed copy nothing else runs. The status row stays at index 4, the upgrade is
+            ' marked failed, the connection is opened again and only the close button comes back.
+            mfMain.ConvertDB = False
+            mfMain.ConnectionOpen()
             butCancel.Enabled = True : Me.Cursor = Cursors.Default
             Exit Sub
         End Try

@@ -1,8 +1,8 @@
 Public Class fNewCar
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        ' Blank means empty or one to three spaces; the dialog stays open with the text selected.
-        If cbNameCar.Text = "" Or cbNameCar.Text = " " Or cbNameCar.Text = "  " Or cbNameCar.Text = "   " Then
+        ' Blank means empty or only white space; the dialog stays open with the text selected.
+        If cbNameCar.Text.Trim = "" Then
             cbNameCar.SelectAll()
             cbNameCar.Focus()
         Else

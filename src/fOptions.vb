@@ -246,9 +246,9 @@ Public Class fOptions
                     ciCurrency.SelectedIndex = 4
             End Select
             If mfMain.dsTMP.Tables("CarList").Rows(0)("LastPrev") = False Then
-                rbLast.Select()
+                rbLast.Checked = True
             Else
-                rbPrev.Select()
+                rbPrev.Checked = True
             End If
             tbNewRun.Text = mfMain.dsTMP.Tables("CarList").Rows(0)("RunBefore")
             If mfMain.dsTMP.Tables("CarList").Rows(0)("PlusMinus") = True Then

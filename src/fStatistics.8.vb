@@ -28,8 +28,9 @@ Partial Public Class fStatistics
     End Sub
 
     Private Sub ContextMenuTree_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles cmTree.Opening
-        ' Copying is offered only for a leaf node.
-        If tvStatistic.SelectedNode.Nodes.Count = 0 Then
+        ' Copying is offered only for a leaf node; with no node selected (the tree was just
+        ' refilled) it is not offered.
+        If tvStatistic.SelectedNode IsNot Nothing AndAlso tvStatistic.SelectedNode.Nodes.Count = 0 Then
             mnuCopySelect.Enabled = True
         Else
             mnuCopySelect.Enabled = False

@@ -367,9 +367,10 @@ Partial Public Class mfMain
                         ODUC.Parameters.AddWithValue("@TypePay", dsCostAct.Tables("Main").Rows(intCount).Item(2).ToString)
                 End Select
 
-                strSQL = strSQL + CStr(CDate(dsCostAct.Tables("Main").Rows(intCount).Item(3)).ToOADate) + ", "
-                ' Numbers are converted with the current culture, which may use a comma. Jet SQL
-                ' needs a dot, so "1234,5" becomes "1234.5".
+                strSQL = strSQL + CStr(CDate(dsCostAct.Tables("Main").Rows(intCount).Item(3)).ToOADate).Replace(",", ".") + ", "
+                ' Numbers, like the date's OLE number with a time part above, are converted with the
+                ' current culture, which may use a comma. Jet SQL needs a dot, so "1234,5" becomes
+                ' "1234.5".
                 strSQL = strSQL + dsCostAct.Tables("Main").Rows(intCount).Item(4).ToString.Replace(",", ".") + ", "
                 strSQL = strSQL + dsCostAct.Tables("Main").Rows(intCount).Item(5).ToString.Replace(",", ".") + ", "
                 strSQL = strSQL + dsCostAct.Tables("Main").Rows(intCount).Item(6).ToString.Replace(",", ".") + ", "

@@ -89,6 +89,7 @@ Partial Public Class mfMain
                 ODDALOCAL.Fill(dsLISTOfOther, "ListOfOther")
             Catch ex As Exception
                 SaveToReport("Ошибка!", "00x09x04: " & ex.Message)
+                ODCLOCAL.Close()
                 Exit Sub
             End Try
             ' I = -1 means the older table has no rows, so there is nothing to copy.
@@ -153,6 +154,7 @@ Partial Public Class mfMain
                     fProgress.Refresh()
                 Next
             End If
+            ODCLOCAL.Close()
         End If
     End Sub
 

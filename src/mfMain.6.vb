@@ -27,11 +27,11 @@ Partial Public Class mfMain
             tbKMPrice.Enabled = False
             lblMiniKMQ.Text = "Недостаточно данных!"
         Else
-            ' Index 0 holds the highest Y seen and index 1 its X. The highest starts at 0, so only
-            ' values above zero replace it, while the lowest is seeded from the first row.
+            ' Index 0 holds the highest Y seen and index 1 its X. The highest and the lowest are both
+            ' seeded from the first row.
             Dim cFloat(1) As Double
             Dim cFloatL(1) As Double
-            cFloat(0) = 0
+            cFloat(0) = CDbl(lvMiniCharts.Items.Item(0).SubItems(1).Text)
             ' The list must have at least one row here, or Items.Item(0) throws. Every CDbl below
             ' parses cell text with the current culture and throws on text that is not a number.
             cFloatL(0) = CDbl(lvMiniCharts.Items.Item(0).SubItems(1).Text)

@@ -53,6 +53,23 @@ Public Class DataBaseTests
                                    Assert.Equal("1,9", Rows("SELECT * FROM Settings WHERE NSettings = 23")(0)("ValueSettings"))
                                    Assert.Equal(0, Rows("SELECT * FROM LRP1").Count)
                                End Sub
+                 ' A backup that cannot be written (a folder stands in its way) fails the upgrade
+                 ' and leaves the database open.
+                 Directory.CreateDirectory(Path.Combine("cs.bd.back", "cs.bd"))
+                 WhenModal(Sub(Dialog)
+                               Dim Convert = DirectCast(Dialog, fConvertDB)
+                               Convert.butGo.PerformClick()
+                               Assert.False(Main.ConvertDB)
+                               Assert.NotEmpty(Rows("SELECT * FROM Settings"))
+                               Assert.True(Convert.butCancel.Enabled)
+                               Convert.DialogResult = DialogResult.Cancel
+                           End Sub)
+                 Main.ConvertDB = True
+                 Cars_Statistics.My.MyProject.Forms.fSplash.Show()
+                 Cars_Statistics.My.MyProject.Forms.fConvertDB.ShowDialog()
+                 Cars_Statistics.My.MyProject.Forms.fConvertDB.Dispose()
+                 Cars_Statistics.My.MyProject.Forms.fSplash.Dispose()
+                 Directory.Delete("cs.bd.back", True)
                  Upgrade()
                  ' A database that has the version row, of an older version.
                  Main.ODUC.CommandText = "UPDATE Settings SET ValueSettings = '1,8' WHERE NSettings = 23"

@@ -5,6 +5,8 @@ Public Class DialogTests
         OnUi(Sub()
                  Dim Section = NewSectionWindow()
                  AddRecord(Section, "Мойка", "300")
+                 Main.ODUC.CommandText = "UPDATE CarList SET LastPrev = False"
+                 Main.ODUC.ExecuteNonQuery()
                  WhenModal(Sub(Dialog)
                                Dim Options = DirectCast(Dialog, fOptions)
                                Assert.Equal("Ауди", Options.cbOptionsCar.Text)
@@ -27,6 +29,14 @@ Public Class DialogTests
                            End Sub)
                  Main.tsbOptions.PerformClick()
                  Assert.Equal(4, Rows("SELECT * FROM CarList")(0)("CarCurrency"))
+                 ' Another section chosen in the dialog shows its own way of counting consumption.
+                 NewSection("Лада")
+                 WhenModal(Sub(Dialog)
+                               DirectCast(Dialog, fOptions).cbOptionsCar.Text = "Ауди"
+                               Assert.True(DirectCast(Dialog, fOptions).rbLast.Checked)
+                               DirectCast(Dialog, fOptions).Cancel_Button.PerformClick()
+                           End Sub)
+                 Main.tsbOptions.PerformClick()
              End Sub)
     End Sub
 

@@ -73,7 +73,7 @@ Public Class FileTests
                                   "ALTER TABLE Main ADD DatePay Date", "ALTER TABLE Main ADD SumPay Double", "ALTER TABLE Main ADD CurrentRun Double", "ALTER TABLE Main ADD LastOil Double",
                                   "ALTER TABLE Main ADD CarComments Varchar", "ALTER TABLE Main ADD PlusMinus Varchar", "ALTER TABLE Main ADD CheckCharts Logical",
                                   "INSERT INTO Main VALUES (1, 'Топливо', '', 45000, 2000, 10500, 40, '', 'Minus', True)",
-                                  "INSERT INTO Main VALUES (2, 'Кредит', '', 45001, 9000, 0, 0, 'банк', 'Minus', True)",
+                                  "INSERT INTO Main VALUES (2, 'Кредит', '', 45001.5, 9000, 0, 0, 'банк', 'Minus', True)",
                                   "INSERT INTO Main VALUES (3, 'Антифриз', 'Другое', 45002, 150, 0, 0, '', 'Minus', False)",
                                   "CREATE TABLE ListOfOther", "ALTER TABLE ListOfOther ADD OtherName Varchar", "ALTER TABLE ListOfOther ADD OtherCheck Logical",
                                   "INSERT INTO ListOfOther VALUES ('Антифриз', True)"}
@@ -94,7 +94,7 @@ Public Class FileTests
                  Dim Imported = Records()
                  Assert.Equal(3, Imported.Count)
                  Assert.Equal({"Топливо", "Кредит/Лизинг", "Другое"}, Imported.Cast(Of DataRow).Select(Function(R) CStr(R("TypePay"))))
-                 Assert.Equal(Date.FromOADate(45001), Imported(1)("DatePay"))
+                 Assert.Equal(Date.FromOADate(45001.5), Imported(1)("DatePay"))
                  Assert.False(Imported(2)("CheckCharts"))
                  Assert.Equal("Антифриз", Rows("SELECT * FROM LO1")(0)("OtherName"))
                  Assert.NotNull(Window("Из NNS"))

@@ -245,6 +245,9 @@ Public Class SectionWindowTests
                                       Press(Tree, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, Node.Bounds.X + 2, Node.Bounds.Y + 2, 0))
                                       Press(Section.cmTree, "OnOpening", New ComponentModel.CancelEventArgs)
                                   End Sub
+                 ' The tree was just filled and no node is selected: a right click on empty space.
+                 Press(Section.cmTree, "OnOpening", New ComponentModel.CancelEventArgs)
+                 Assert.False(Section.mnuCopySelect.Enabled)
                  Tree.SelectedNode = Branch
                  RightClick(Leaf)
                  Assert.True(Section.mnuCopySelect.Enabled)
