@@ -56,7 +56,6 @@ Public Class fCharts
 
 
     Private Sub fCharts_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Deactivate
-        Dim a As Boolean
 
     End Sub
 
@@ -590,8 +589,7 @@ NextRow:
             Dim Masht As Double = Chart.Width / mfMain.lvMiniCharts.Items.Count
             Dim Ssl As Integer = 1
             If Masht < 50 Then
-                Dim KoZam As Integer = 50 / Masht
-                Ssl = KoZam
+                Ssl = 50 / Masht
             End If
 
             fProgress.Refresh()
@@ -825,8 +823,7 @@ NextRow:
             Dim Masht As Double = Chart.Width / mfMain.lvMiniCharts.Items.Count
             Dim Ssl As Integer = 1
             If Masht < 50 Then
-                Dim KoZam As Integer = 50 / Masht
-                Ssl = KoZam
+                Ssl = 50 / Masht
             End If
 
             fProgress.Refresh()
@@ -1724,8 +1721,7 @@ NextRow:
     ''' </summary>
     Private Sub ChartsDraw(ByVal SeasonsOrNot As Boolean, ByVal ChartType As String, ByVal YTxt As String)
 
-        Dim tttt As Integer
-        Dim nn As Boolean = True
+        Dim Row As Integer
         Dim MaxMin(1) As Double
         Dim MinMax(1) As Double
 
@@ -1735,28 +1731,28 @@ NextRow:
         MaxMin(0) = 0
         MinMax(0) = CDbl(mfMain.lvMiniCharts.Items(0).SubItems(1).Text)
 
-        For tttt = 0 To mfMain.lvMiniCharts.Items.Count - 1
+        For Row = 0 To mfMain.lvMiniCharts.Items.Count - 1
             ' An item whose text does not convert with CDbl is passed over here instead of
             ' aborting the search.
             Try
-                If CDbl(mfMain.lvMiniCharts.Items(tttt).SubItems(1).Text) > MaxMin(0) Then
-                    MaxMin(0) = CDbl(mfMain.lvMiniCharts.Items(tttt).SubItems(1).Text)
-                    MaxMin(1) = CDbl(mfMain.lvMiniCharts.Items(tttt).SubItems(0).Text)
+                If CDbl(mfMain.lvMiniCharts.Items(Row).SubItems(1).Text) > MaxMin(0) Then
+                    MaxMin(0) = CDbl(mfMain.lvMiniCharts.Items(Row).SubItems(1).Text)
+                    MaxMin(1) = CDbl(mfMain.lvMiniCharts.Items(Row).SubItems(0).Text)
                 End If
             Catch ex As Exception
 
             End Try
 
             Try
-                If CDbl(mfMain.lvMiniCharts.Items(tttt).SubItems(1).Text) < MinMax(0) Then
-                    MinMax(0) = CDbl(mfMain.lvMiniCharts.Items(tttt).SubItems(1).Text)
-                    MinMax(1) = CDbl(mfMain.lvMiniCharts.Items(tttt).SubItems(0).Text)
+                If CDbl(mfMain.lvMiniCharts.Items(Row).SubItems(1).Text) < MinMax(0) Then
+                    MinMax(0) = CDbl(mfMain.lvMiniCharts.Items(Row).SubItems(1).Text)
+                    MinMax(1) = CDbl(mfMain.lvMiniCharts.Items(Row).SubItems(0).Text)
                 End If
             Catch ex As Exception
 
             End Try
 
-        Next tttt
+        Next Row
 
         fProgress.Refresh()
 
@@ -1766,8 +1762,7 @@ NextRow:
         Dim Masht As Double = Chart.Width / mfMain.lvMiniCharts.Items.Count
         Dim Ssl As Integer = 1
         If Masht < 50 Then
-            Dim KoZam As Integer = 50 / Masht
-            Ssl = KoZam
+            Ssl = 50 / Masht
         End If
 
 
@@ -1811,11 +1806,10 @@ NextRow:
         Chart.ChartAreas(0).AxisY.Maximum = Math.Round(MaxMin(0), 2) + Math.Round((Prom * 5) / 100, 2) ' + 5 единиц сверху
 
 
-        ' nn is True, so this Case is the one taken when SeasonsOrNot is True.
         Select Case SeasonsOrNot
             Case False
                 Chart.ChartAreas(0).AxisX.LabelStyle.Angle = 0
-            Case nn
+            Case True
                 Chart.ChartAreas(0).AxisX.LabelStyle.Angle = -90
         End Select
 
@@ -1893,8 +1887,6 @@ NextRow:
 
         End If
 
-        tttt = 10
-
 
         fProgress.lblProgress.Text = "Done."
         fProgress.Refresh()
@@ -1922,7 +1914,7 @@ NextRow:
         Chart.ChartAreas(0).AxisX.LabelStyle.Font = New Font(FontFamily.GenericSansSerif, 8)
         Chart.ChartAreas(0).AxisY.LabelStyle.Font = New Font(FontFamily.GenericSansSerif, 8)
         Chart.Series.Clear()
-        Chart.Series.Add(CStr(0))
+        Chart.Series.Add("0")
         Chart.Series.Item(0).ChartArea = Chart.ChartAreas(0).Name
         Chart.Series.Item(0).ChartType = DataVisualization.Charting.SeriesChartType.Pie
 
@@ -1947,7 +1939,7 @@ NextRow:
 
         ' The legend is rebuilt here because ChartsDraw clears all legends for the line charts.
         Chart.Legends.Clear()
-        Chart.Legends.Add(CStr(0))
+        Chart.Legends.Add("0")
         Chart.Legends.Item(0).Alignment = StringAlignment.Center
         Chart.Legends.Item(0).BackColor = Color.DarkGray
 

@@ -16,7 +16,7 @@ Partial Public Class fStatistics
         tbSum.Text = ""
         tbRun.Tag = ""
         chbRun.Checked = False
-        tbRun.Text = CStr(0) : tbRun.Enabled = False
+        tbRun.Text = "0" : tbRun.Enabled = False
         tbComments.Text = ""
         scStstistics.SplitterDistance = 268
         ciRecType.Focus()

@@ -14,7 +14,7 @@ Partial Public Class fStatistics
         rbMinus.Checked = True : rbMinus.Enabled = False : rbPlus.Enabled = False
         ' Every kind starts from this reset state, so a branch only has to enable what it needs;
         ' the fuel amount returns to 0 on each change.
-        cbRecOther.Enabled = False : tbOil.Enabled = False : tbOil.Text = CStr(0)
+        cbRecOther.Enabled = False : tbOil.Enabled = False : tbOil.Text = "0"
         Select Case ciRecType.SelectedItem.Text
             Case "Топливо"
                 cbRecOther.Text = "Топливо" : tbOil.Enabled = True : tbOil.Focus()
@@ -46,7 +46,7 @@ Partial Public Class fStatistics
             ' type.
             Case Else
                 rbMinus.Enabled = True : rbPlus.Enabled = True
-                tbOil.Enabled = False : tbOil.Text = CStr(0)
+                tbOil.Enabled = False : tbOil.Text = "0"
                 cbRecOther.Text = "Другое" : cbRecOther.Enabled = True : cbRecOther.Focus()
         End Select
     End Sub
@@ -117,7 +117,7 @@ Partial Public Class fStatistics
                 ' Tag keeps the typed mileage while the box is disabled and showing 0, and it is
                 ' restored when the box is checked again.
                 tbRun.Tag = tbRun.Text
-                tbRun.Text = CStr(0) : tbRun.Enabled = False
+                tbRun.Text = "0" : tbRun.Enabled = False
             Case True
                 tbRun.Enabled = True : tbRun.Text = tbRun.Tag
         End Select

@@ -291,7 +291,7 @@ Partial Public Class fStatistics
                     ' At the starting mileage there is no distance to divide by, so 0 is used and
                     ' later shown as "-".
                     If dsLocal.Tables(CarTable.ToString).Rows(TLV).Item(5) - NewRun = 0 Then
-                        LVList = CInt(0)
+                        LVList = 0
                     Else
                         LVList = Math.Round(FVar / (dsLocal.Tables(CarTable.ToString).Rows(TLV).Item(5) - NewRun), 2)
                     End If
@@ -299,7 +299,7 @@ Partial Public Class fStatistics
                     If CheckNewRun > 0 Then
                         LVList = Math.Round(FVar / (CheckNewRun - NewRun), 2)
                     Else
-                        LVList = CInt(0)
+                        LVList = 0
                     End If
 
                 End If

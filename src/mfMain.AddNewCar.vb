@@ -284,7 +284,6 @@ Partial Public Class mfMain
         Dim ODCAC As OleDbConnection
         Dim ODDACA As OleDbDataAdapter
         Dim ODUCA As OleDbCommand
-        Dim ODUCB As OleDbCommand
         Dim dsCostAct As DataSet
 
         '>>Если мы выбирали инициализацию и копирование, то на то нам пока надо!
@@ -299,7 +298,6 @@ Partial Public Class mfMain
             ODCAC = New OleDbConnection
             ODDACA = New OleDbDataAdapter
             ODUCA = New OleDbCommand
-            ODUCB = New OleDbCommand
             dsCostAct = New DataSet
 
             '>>Устанавливаем строку подключения к Базе Данных XXXX

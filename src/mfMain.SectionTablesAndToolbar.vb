@@ -71,7 +71,6 @@ Partial Public Class mfMain
             Dim ODCLOCAL As New OleDbConnection
             Dim ODDALOCAL As New OleDbDataAdapter
             Dim ODUCLOCAL As New OleDbCommand
-            Dim ODUCLOCALINS As New OleDbCommand
             Dim dsLISTOfOther As New DataSet
             ODCLOCAL.ConnectionString = "Jet OLEDB:Global Partial Bulk Ops=2;Jet OLEDB:Registry Path=;Jet OLEDB:Database Locking Mode=1;Jet OLEDB:Database Password=DB_PASSWORD_PLACEHOLDER;Data Source=" & fnNNS & ";Password=;Jet OLEDB:Engine Type=5;Jet OLEDB:Global Bulk Transactions=1;Provider=""Microsoft.Jet.OLEDB.4.0"";Jet OLEDB:System database=;Jet OLEDB:SFP=False;Extended Properties=;Mode=Share Deny None;Jet OLEDB:New Database Password=;Jet OLEDB:Create System Database=False;Jet OLEDB:Don't Copy Locale on Compact=False;Jet OLEDB:Compact Without Replica Repair=False;User ID=Admin;Jet OLEDB:Encrypt Database=False"
             ODDALOCAL.SelectCommand = ODUCLOCAL
