@@ -2,7 +2,7 @@ Imports System.Windows.Forms.DataVisualization.Charting
 Partial Public Class fStatistics
     Inherits System.Windows.Forms.Form
 
-    Public Sub ShowDataS()
+    Public Sub ShowDataForFindIndex()
         Dim I, J As Integer
         Dim TmpS As String
         Dim TmpD As String

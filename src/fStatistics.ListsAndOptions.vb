@@ -2,7 +2,7 @@ Partial Public Class fStatistics
     Inherits System.Windows.Forms.Form
 
     Public Sub LoadList()
-        ' Same order as ShowDataS, so the rows follow date, mileage and number.
+        ' Same order as ShowDataForFindIndex, so the rows follow date, mileage and number.
         mfMain.ODDA.SelectCommand.CommandText = "SELECT * FROM " & CarTable.ToString & " ORDER BY DatePay, CurrentRun, NumberPay"
         dsLocal.Clear()
         Try

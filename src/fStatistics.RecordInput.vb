@@ -57,7 +57,7 @@ Partial Public Class fStatistics
         Dim i As Integer
         Dim NDate As Date
 
-        ShowDataS()
+        ShowDataForFindIndex()
 
         If NoRecS Then
             'Основные элементы управления, т.к. и дата и пробег не подходят.

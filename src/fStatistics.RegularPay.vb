@@ -52,7 +52,7 @@ Partial Public Class fStatistics
             End If
             LoadName = mfMain.dsTMP.Tables(LRP).Rows(i).Item("RPayName")
             ListItem = New ListViewItem(LoadName)
-            ' The Tag keeps column 0, and TakeRP0 and TakeRP1 use it as NumberRPay when they write
+            ' The Tag keeps column 0, and TakeRPDaily and TakeRPWeekly use it as NumberRPay when they write
             ' back the last fill date.
             ListItem.Tag = mfMain.dsTMP.Tables(LRP).Rows(i).Item(0)
             If mfMain.dsTMP.Tables(LRP).Rows(i).Item("AutoRPay") = True Then
@@ -146,22 +146,22 @@ Partial Public Class fStatistics
         Dim TypeRPName As String = lvRegularPay.Items(id).SubItems(3).Text
         Select Case TypeRPName
             Case "Ежедневно"
-                TakeRP0(id, True)
+                TakeRPDaily(id, True)
             Case "Раз в неделю"
-                TakeRP1(id, True)
+                TakeRPWeekly(id, True)
             Case "Ежемесячно"
-                TakeRP2(id, True)
+                TakeRPMonthly(id, True)
             Case "Ежегодно"
-                TakeRP3(id, True)
+                TakeRPYearly(id, True)
             Case "Ежеквартально"
-                TakeRP4(id, True)
+                TakeRPQuarterly(id, True)
             Case "Раз в полгода"
-                TakeRP5(id, True)
+                TakeRPHalfYearly(id, True)
         End Select
 
     End Sub
 
-    Private Sub TakeRP0(id As Integer, autoRP As Boolean)
+    Private Sub TakeRPDaily(id As Integer, autoRP As Boolean)
 
         Dim CurrentNamePay As String
         Dim CurrentTypePay As String
@@ -297,17 +297,17 @@ NDatePay:
         Dim TypeRPName As String = lvRegularPay.Items(lvRegularPay.FocusedItem.Index).SubItems(3).Text
         Select Case TypeRPName
             Case "Ежедневно"
-                TakeRP0(lvRegularPay.FocusedItem.Index, False)
+                TakeRPDaily(lvRegularPay.FocusedItem.Index, False)
             Case "Раз в неделю"
-                TakeRP1(lvRegularPay.FocusedItem.Index, False)
+                TakeRPWeekly(lvRegularPay.FocusedItem.Index, False)
             Case "Ежемесячно"
-                TakeRP2(lvRegularPay.FocusedItem.Index, False)
+                TakeRPMonthly(lvRegularPay.FocusedItem.Index, False)
             Case "Ежегодно"
-                TakeRP3(lvRegularPay.FocusedItem.Index, False)
+                TakeRPYearly(lvRegularPay.FocusedItem.Index, False)
             Case "Ежеквартально"
-                TakeRP4(lvRegularPay.FocusedItem.Index, False)
+                TakeRPQuarterly(lvRegularPay.FocusedItem.Index, False)
             Case "Раз в полгода"
-                TakeRP5(lvRegularPay.FocusedItem.Index, False)
+                TakeRPHalfYearly(lvRegularPay.FocusedItem.Index, False)
         End Select
         ' Reloading refreshes the last-date column, which the next run reads back.
         LoadRegularPay()
@@ -318,7 +318,7 @@ NDatePay:
 
     End Sub
 
-    Private Sub TakeRP1(id As Integer, autoRP As Boolean)
+    Private Sub TakeRPWeekly(id As Integer, autoRP As Boolean)
 
         Dim CurrentNamePay As String
         Dim CurrentTypePay As String

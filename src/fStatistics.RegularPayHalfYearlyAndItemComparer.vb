@@ -8,7 +8,7 @@ Partial Public Class fStatistics
     '----------------------------------- Регулярные платежи (ЗПЧ)
 
     '-Регулярные платежи----------------7-----------------------
-    Private Sub TakeRP5(ByVal id As Integer, ByVal autoRP As Boolean)
+    Private Sub TakeRPHalfYearly(ByVal id As Integer, ByVal autoRP As Boolean)
         Dim Per1, Per2 As Date
         Dim NameRP As String
         Dim TypeRP As String

@@ -6,7 +6,7 @@ Partial Public Class fStatistics
     ''' that is later, every month up to the end date or today that has no record is given one. With
     ''' autoRP set, nothing is asked.
     ''' </summary>
-    Private Sub TakeRP2(ByVal id As Integer, ByVal autoRP As Boolean) 'По месяцам
+    Private Sub TakeRPMonthly(ByVal id As Integer, ByVal autoRP As Boolean) 'По месяцам
         Dim lvRegularPayMember As String = lvRegularPay.Items(id).Text
         Dim lvRegularPayTypePay As String = lvRegularPay.Items(id).SubItems(7).Text
         ' Columns 1, 2 and 6 must hold text that converts to a date, otherwise the conversion
@@ -150,10 +150,10 @@ p2:
 
     End Sub
     ''' <summary>
-    ''' Yearly fill, following the same rules as TakeRP2. A year counts as filled if any record with
+    ''' Yearly fill, following the same rules as TakeRPMonthly. A year counts as filled if any record with
     ''' this name falls between 01.01 and 31.12.
     ''' </summary>
-    Private Sub TakeRP3(ByVal id As Integer, ByVal autoRP As Boolean) 'По годам
+    Private Sub TakeRPYearly(ByVal id As Integer, ByVal autoRP As Boolean) 'По годам
         Dim lvRegularPayMember As String = lvRegularPay.Items(id).Text
         Dim lvRegularPayTypePay As String = lvRegularPay.Items(id).SubItems(7).Text
         Dim FirstDate As DateTime = lvRegularPay.Items(id).SubItems(1).Text
@@ -249,10 +249,10 @@ p3:
         End Try
     End Sub
     ''' <summary>
-    ''' Quarterly fill, following the same rules as TakeRP2, stepping three months from the same
+    ''' Quarterly fill, following the same rules as TakeRPMonthly, stepping three months from the same
     ''' starting date.
     ''' </summary>
-    Private Sub TakeRP4(ByVal id As Integer, ByVal autoRP As Boolean) 'По кварталам
+    Private Sub TakeRPQuarterly(ByVal id As Integer, ByVal autoRP As Boolean) 'По кварталам
         Dim lvRegularPayMember As String = lvRegularPay.Items(id).Text
         Dim lvRegularPayTypePay As String = lvRegularPay.Items(id).SubItems(7).Text
         Dim FirstDate As DateTime = lvRegularPay.Items(id).SubItems(1).Text

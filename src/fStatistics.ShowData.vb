@@ -19,7 +19,7 @@ Partial Public Class fStatistics
         Cursor = Cursors.WaitCursor
         LoadOptionsStatistics()
         LoadOtherList()
-        ShowDataS()
+        ShowDataForFindIndex()
 
         'отображение записей в списке
         lvHistory.BeginUpdate()
@@ -672,7 +672,7 @@ Partial Public Class fStatistics
 
             SetStatusBar(True)
             mfMain.MiniChoice()
-            ShowD()
+            ShowStatisticsTree()
             Cursor = Cursors.Default
             lvHistory.Refresh()
             lvHistory.Focus()
@@ -695,7 +695,7 @@ Partial Public Class fStatistics
             ' EndUpdate must run on this path too, pairing the BeginUpdate before the groups are
             ' built.
             lvHistory.EndUpdate()
-            ShowD()
+            ShowStatisticsTree()
             Cursor = Cursors.Default
             lvHistory.Focus()
             EndLoad = True

@@ -6,7 +6,7 @@ Partial Public Class fStatistics
     ''' fuel use by season and year, service status, and refuel and wash counts. It exits early,
     ''' leaving the tree as it was, if the query fails or finds no rows.
     ''' </summary>
-    Private Sub ShowD()
+    Private Sub ShowStatisticsTree()
         Dim Count As Integer
 
         Dim BornDate As Date

@@ -12,7 +12,7 @@ Partial Public Class mfMain
     ''' before the values in the max/min texts. False draws MiniChart2 in cPenForKM, and txtT is
     ''' then not used.
     ''' </summary>
-    Private Sub DrawMiniOilPrice(ByVal txtT As String, ByVal HighOrLow As Boolean)
+    Private Sub DrawMiniChart(ByVal txtT As String, ByVal HighOrLow As Boolean)
 
         ' Each Select below has Case False and Case cHigh, which covers both Boolean values, so
         ' exactly one chart is touched per branch.

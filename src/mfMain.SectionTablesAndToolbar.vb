@@ -520,16 +520,16 @@ Partial Public Class mfMain
             ' one.
             Case "Стоимость литра топлива"
                 MiniOilPriceData(True)
-                DrawMiniOilPrice("цена за л.: ", True)
+                DrawMiniChart("цена за л.: ", True)
             Case "Залито литров на заправке"
                 MiniOilQuantData(True)
-                DrawMiniOilPrice("л.: ", True)
+                DrawMiniChart("л.: ", True)
             Case "Пробег на заправке"
                 MiniRunOnFillData(True)
-                DrawMiniOilPrice("пробег: ", True)
+                DrawMiniChart("пробег: ", True)
             Case "Расход топлива"
                 MiniOilRunData(True)
-                DrawMiniOilPrice("л./100 км.: ", True)
+                DrawMiniChart("л./100 км.: ", True)
             Case "Cтоимость 1 км. пробега"
                 MiniKMPriceData(True)
                 DrawKMPrice(True)
@@ -538,16 +538,16 @@ Partial Public Class mfMain
         Select Case MiniKMData
             Case "Стоимость литра топлива"
                 MiniOilPriceData(False)
-                DrawMiniOilPrice("цена за л.: ", False)
+                DrawMiniChart("цена за л.: ", False)
             Case "Залито литров на заправке"
                 MiniOilQuantData(False)
-                DrawMiniOilPrice("л.: ", False)
+                DrawMiniChart("л.: ", False)
             Case "Пробег на заправке"
                 MiniRunOnFillData(False)
-                DrawMiniOilPrice("пробег: ", False)
+                DrawMiniChart("пробег: ", False)
             Case "Расход топлива"
                 MiniOilRunData(False)
-                DrawMiniOilPrice("л./100 км.: ", False)
+                DrawMiniChart("л./100 км.: ", False)
             Case "Cтоимость 1 км. пробега"
                 MiniKMPriceData(False)
                 DrawKMPrice(False)
