@@ -52,8 +52,8 @@ Partial Public Class fStatistics
             End If
             LoadName = mfMain.dsTMP.Tables(LRP).Rows(i).Item("RPayName")
             ListItem = New ListViewItem(LoadName)
-            ' The Tag keeps column 0, and TakeRPDaily and TakeRPWeekly use it as NumberRPay when they write
-            ' back the last fill date.
+            ' The Tag keeps column 0, and TakeRPDaily and TakeRPWeekly use it as NumberRPay when they
+            ' write back the last fill date.
             ListItem.Tag = mfMain.dsTMP.Tables(LRP).Rows(i).Item(0)
             If mfMain.dsTMP.Tables(LRP).Rows(i).Item("AutoRPay") = True Then
                 ' RegularPayAction reads image 4 as not automatic and skips it, so these indices

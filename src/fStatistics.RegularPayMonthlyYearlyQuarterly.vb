@@ -150,8 +150,8 @@ p2:
 
     End Sub
     ''' <summary>
-    ''' Yearly fill, following the same rules as TakeRPMonthly. A year counts as filled if any record with
-    ''' this name falls between 01.01 and 31.12.
+    ''' Yearly fill, following the same rules as TakeRPMonthly. A year counts as filled if any record
+    ''' with this name falls between 01.01 and 31.12.
     ''' </summary>
     Private Sub TakeRPYearly(ByVal id As Integer, ByVal autoRP As Boolean) 'По годам
         Dim lvRegularPayMember As String = lvRegularPay.Items(id).Text
@@ -249,8 +249,8 @@ p3:
         End Try
     End Sub
     ''' <summary>
-    ''' Quarterly fill, following the same rules as TakeRPMonthly, stepping three months from the same
-    ''' starting date.
+    ''' Quarterly fill, following the same rules as TakeRPMonthly, stepping three months from the
+    ''' same starting date.
     ''' </summary>
     Private Sub TakeRPQuarterly(ByVal id As Integer, ByVal autoRP As Boolean) 'По кварталам
         Dim lvRegularPayMember As String = lvRegularPay.Items(id).Text
